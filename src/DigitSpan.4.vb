@@ -1,4 +1,3 @@
-Imports System.String
 Imports System.IO.StreamReader
 Imports System.IO.StreamWriter
 Imports System.Threading
@@ -435,7 +434,7 @@ Partial Public Class DigitSpan
     End Sub
 
     Private Sub btnA01ExitDigitSpan_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnA01ExitDigitSpan.Click
-        bpvCalledFromA01Exit = True
+        bpvA01ExitButtonPressed = True
         Close()
     End Sub
 
