@@ -158,9 +158,10 @@ Partial Public Class DigitSpan
         Next
         bpvDBFClearDemographicsScreen = True
         ' Resetting both names means the next generated file name is not overridden by an earlier
-        ' import.
+        ' import, and the next record builds its file name from its own fields again.
         spvDBFCurrentUserFileName = ""
         spvDBFCurrentExternalFileName = ""
+        bpvDBFSurpressFileNameUpdates = False
     End Function
 
     Private Function bpvDBFClearDemographics() As Boolean

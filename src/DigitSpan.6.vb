@@ -287,12 +287,12 @@ N829:
         '
     End Function
     '
-    ' turns a dd-mm-yyyy style date around to yyyy first
+    ' turns a dd-mm-yyyy style date around to yyyy-mm-dd
     '
     Private Function spvSpinDate(ByVal sAnyDate As String) As String
         Dim sDate As String = sAnyDate.Replace("/", "-").Replace("_", "-").Replace(",", "-").Replace(" ", "-").Replace(".", "-")
         If sDate(2) = "-" And sDate(5) = "-" And Len(sDate) = 10 Then
-            Return sDate.Substring(6, 4) & sDate(2) & sDate.Substring(0, 5)
+            Return sDate.Substring(6, 4) & sDate(2) & sDate.Substring(3, 2) & sDate(2) & sDate.Substring(0, 2)
         End If
         Return sDate
     End Function

@@ -144,7 +144,11 @@ Friend NotInheritable Class Driver
                     If box.DialogResult <> DialogResult.None Then Continue For
                     Dim t = box.GetType()
                     Boxes.Add(box.Text & "|" & CStr(t.GetField("msgbox_text", Flags).GetValue(box)))
-                    box.DialogResult = If(Answers.Count > 0, Answers.Dequeue(), CType(t.GetField("buttons", Flags).GetValue(box), Button())(0).DialogResult)
+                    If Answers.Count > 0 Then
+                        box.DialogResult = Answers.Dequeue()
+                    Else
+                        CType(t.GetField("buttons", Flags).GetValue(box), Button())(0).PerformClick()
+                    End If
                 Case "DialogForm"
                     ' The click runs after this tick, so that this timer can answer a box the dialog opens.
                     Dim dialog = box.GetType().GetField("owner", Flags).GetValue(box)
