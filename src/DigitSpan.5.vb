@@ -406,6 +406,11 @@ Partial Public Class DigitSpan
                             spvDigitSpanTest = pgC00DemographicsPage.Controls("txtDBF" & ipbX.ToString("00")).Text
                             spvTestSeries = spvScoreTests(spvDigitSpanTest)
                             If spvTestSeries = "Error" Then spvTestSeries = "Scores: "
+                            ' The "Scores:" summary read back from the saved record is not an item,
+                            ' as in the .DST above.
+                            Do While Microsoft.VisualBasic.Left(spvDigitSpanTest & Space(7), 7) = "Scores:"
+                                spvDigitSpanTest = Mid(spvDigitSpanTest, InStr(spvDigitSpanTest, vbCrLf) + 2)
+                            Loop
                             ' The leading vbCrLf makes the first item slot find a break at
                             ' position 1, so the 60-character score column is emitted once, before
                             ' the item columns.

@@ -673,7 +673,8 @@ Partial Public Class DigitSpan
     End Sub
 
     Private Sub btnD01StartTestV2_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnD01StartTestV2.LostFocus
-        bpbWaitingForNextButtonClick = False
+        ' A hidden button can keep the focus under Mono; its LostFocus must not end the keypad wait.
+        If btnD01StartTestV2.Visible Then bpbWaitingForNextButtonClick = False
     End Sub
 
     Private Sub btnC05CancelRecord_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnC05CancelRecord.Click

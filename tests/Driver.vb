@@ -92,9 +92,9 @@ Friend NotInheritable Class Driver
         Pump(20)
     End Sub
 
-    Public Sub PressKey(target As Control, key As Char)
+    Public Sub PressKey(target As Control, key As Char, Optional pump As Boolean = True)
         GetType(Control).GetMethod("OnKeyPress", Flags).Invoke(target, {New KeyPressEventArgs(key)})
-        Pump(20)
+        If pump Then Me.Pump(20)
     End Sub
 
     Public Function Field(name As String) As Object
