@@ -93,7 +93,7 @@ Partial Public Class DigitSpan
             lvFlagSuccess = bpvDBFClearDemographics()
 
             Try
-                spvDBFCurrentUserFileName = spvClientDataPath & lvFileName
+                spvDBFCurrentUserFileName = spvSavedReportsPath & lvFileName
                 lvFlagSuccess = bpvDBFLoadData(spvDBFCurrentUserFileName)
             Catch ex As Exception
                 ' OK still goes on to the save step for this file. Cancel ends the whole batch.
