@@ -203,7 +203,7 @@ Partial Public Class DigitSpan
     Private Sub INI_PutINIValue(ByVal sKey As String, ByVal sValue As String)
         Dim bKeyFound As Boolean
         Dim srINI As New System.IO.StreamReader(sINI_CurrentINIFullFileName)
-        Dim swTemp As New System.IO.StreamWriter(Strings.Left(sINI_CurrentINIFullFileName, InStr(sINI_CurrentINIFullFileName, ".")) & "TMP")
+        Dim swTemp As New System.IO.StreamWriter(Strings.Left(sINI_CurrentINIFullFileName, InStrRev(sINI_CurrentINIFullFileName, ".")) & "TMP")
         bKeyFound = False
         Do While Not srINI.EndOfStream
             Dim sLine As String = srINI.ReadLine()
@@ -229,7 +229,7 @@ Partial Public Class DigitSpan
         swTemp.Close()
         swTemp.Dispose()
         My.Computer.FileSystem.DeleteFile(sINI_CurrentINIFullFileName)
-        My.Computer.FileSystem.RenameFile(Strings.Left(sINI_CurrentINIFullFileName, InStr(sINI_CurrentINIFullFileName, ".")) & "TMP", My.Computer.FileSystem.GetName(sINI_CurrentINIFullFileName))
+        My.Computer.FileSystem.RenameFile(Strings.Left(sINI_CurrentINIFullFileName, InStrRev(sINI_CurrentINIFullFileName, ".")) & "TMP", My.Computer.FileSystem.GetName(sINI_CurrentINIFullFileName))
     End Sub
 
     Private Function spvAdjustDriveLetter(ByVal sAnyPath As String) As String

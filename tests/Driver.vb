@@ -45,7 +45,7 @@ Friend NotInheritable Class Driver
     ''' <param name="ini">INI lines that take the place of the shipped ones.</param>
     Private Sub New(catalog As String(), ini As String())
         Dim build As String = Path.GetDirectoryName(New Uri(GetType(Driver).Assembly.CodeBase).LocalPath)
-        Folder = Path.Combine(Path.GetTempPath(), "DigitSpanTest" & Guid.NewGuid().ToString("N"))
+        Folder = Path.Combine(Path.GetTempPath(), "DigitSpan.Tests", Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Path.Combine(Folder, "Data"))
         Directory.CreateDirectory(Path.Combine(Folder, "Sounds"))
         For Each wav In Directory.GetFiles(Path.Combine(build, "Sounds"))
