@@ -568,6 +568,7 @@ N829:
         ' The dialog's Tag must hold the name of a control on the demographics page, which
         ' receives the chosen file name.
         pgC00DemographicsPage.Controls.Item(dlgC04BrowsForLocation.Tag).text = dlgC04BrowsForLocation.FileName
+        spvDBFCurrentExternalFileName = dlgC04BrowsForLocation.FileName
         '
     End Sub
     '

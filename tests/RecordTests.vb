@@ -133,14 +133,22 @@ Public Class RecordTests
     End Sub
 
     <Fact>
-    Public Sub BrowsePutsTheChosenPathIntoTheFileNameField()
+    Public Sub BrowseChoosesTheFileThatTheRecordIsSavedTo()
         Driver.Run(Sub(d)
                        d.LogIn()
                        d.Click("btnC01CreateNewRecord")
+                       d.Type("txtDBF01", "S002")
+                       d.Type("txtDBF02", "2")
+                       d.Type("txtDBF04", "50")
+                       d.Ctl(Of ComboBox)("cbodbf05").Text = "Male"
                        d.FileToPick = Path.Combine(d.Folder, "Data", "chosen.DST")
                        File.WriteAllText(d.FileToPick, "")
                        d.Click("btnC04BrowseForFiles")
                        Assert.Equal(d.FileToPick, d.Ctl(Of TextBox)("txtDBF07").Text)
+                       d.Click("btnC03SaveCurrentRecord")
+                       Assert.Equal("File exists|The file " & d.FileToPick & " exists already. Overwrite it?", d.Boxes.Last())
+                       Assert.Contains(" <SUBJECT> S002 </SUBJECT>", File.ReadAllLines(d.FileToPick))
+                       Assert.False(File.Exists(Path.Combine(d.Folder, "Data", "DS_S0022.DST")))
                    End Sub)
     End Sub
 
