@@ -2,6 +2,7 @@ Partial Public Class DigitSpan
     Inherits System.Windows.Forms.Form
 
     Private Sub DigitSpan_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        End
     End Sub
 
     Private Sub DigitSpan_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress

@@ -23,6 +23,8 @@ Public Class DigitSpanTestTests
                                               Case 1
                                                   d.Answers.Enqueue(DialogResult.Cancel)
                                                   d.Form.Close()
+                                                  d.Answers.Enqueue(DialogResult.OK)
+                                                  d.Form.Close()
                                               Case 3
                                                   If Not d.Boxes.Any(Function(b) b.StartsWith("Waiting for an answer, trial01/01/01678|")) Then trial -= 1 : Return
                                                   For Each key In answers.Dequeue().Replace("<", ChrW(8))
@@ -44,8 +46,10 @@ Public Class DigitSpanTestTests
 
                        Assert.Empty(answers)
                        Assert.Equal({"Digit Span Test|Ready to start the Digit Span Test?", "Test in progress|A test is running. Exiting now leaves it unfinished. Exit anyway?",
+                                     "Test in progress|A test is running. Exiting now leaves it unfinished. Exit anyway?",
                                      "Waiting for an answer, trial01/01/01678|No answer yet. Please type the digits and press Next.",
                                      "Help|Retry goes on with the test. Cancel saves the record and ends the program."}, d.Boxes)
+                       Assert.Equal(1, d.Closings)
                        Assert.Equal(6, screens.Count)
                        Assert.StartsWith("You will see and hear a list of digits", screens(0))
                        Assert.StartsWith("Part 1: repeat the digits in the same order.", screens(1))

@@ -17,6 +17,8 @@ Friend NotInheritable Class Driver
     ''' <summary>Buttons to press in the coming message boxes; the first button when empty.</summary>
     Public ReadOnly Answers As New Queue(Of DialogResult)
     Public FileToPick As String
+    ''' <summary>How often the form's own FormClosing let it close. The form is kept open all the same: its FormClosed ends the process.</summary>
+    Public Closings As Integer
     ''' <summary>Runs on the UI thread every few milliseconds while the form waits.</summary>
     Public Script As Action
     Private ReadOnly OldDirectory As String = Environment.CurrentDirectory
@@ -63,6 +65,7 @@ Friend NotInheritable Class Driver
     ''' <summary>Starts the program's form as the program does, with its files in this folder.</summary>
     Public Sub Start()
         Form = New DigitSpan()
+        AddHandler Form.FormClosing, AddressOf KeepOpen
         SetField("spvCurPath", Folder)
         SetField("spvCurFullINIFileName", Folder & "\DigitSpan.INI")
         SetField("spvCurFullMessageFile", Folder & "\DigitSpanMessages.XML")
@@ -158,6 +161,11 @@ Friend NotInheritable Class Driver
                     box.BeginInvoke(New MethodInvoker(AddressOf CType(GetType(FileDialog).GetField("openSaveButton", Flags).GetValue(dialog), Button).PerformClick))
             End Select
         Next
+    End Sub
+
+    Private Sub KeepOpen(sender As Object, e As FormClosingEventArgs)
+        If Not e.Cancel Then Closings += 1
+        e.Cancel = True
     End Sub
 
     Private Sub ScriptTimer_Tick(sender As Object, e As EventArgs) Handles ScriptTimer.Tick

@@ -21,12 +21,14 @@ Public Class StartTests
         Driver.Run(Sub(d)
                        d.Answers.Enqueue(DialogResult.Cancel)
                        d.Form.Close()
-                       Assert.Equal({"Exit Digit Span|Do you want to exit Digit Span?"}, d.Boxes)
-                       Assert.True(d.Form.Visible)
+                       d.Form.Close()
+                       Assert.Equal(2, d.Boxes.Count)
+                       Assert.All(d.Boxes, Sub(b) Assert.Equal("Exit Digit Span|Do you want to exit Digit Span?", b))
+                       Assert.Equal(1, d.Closings)
 
                        d.Click("btnA01ExitDigitSpan")
-                       Assert.True(d.Form.IsDisposed)
-                       Assert.Single(d.Boxes)
+                       Assert.Equal(2, d.Closings)
+                       Assert.Equal(2, d.Boxes.Count)
                    End Sub)
     End Sub
 End Class
