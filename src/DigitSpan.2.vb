@@ -381,7 +381,7 @@ Partial Public Class DigitSpan
         Dim iAPS_CloseTagPos As Integer = InStr(sXMLLine.Trim, ">", CompareMethod.Binary)
 
         If iAPS_OpenTagPos > 0 And iAPS_CloseTagPos > 0 And iAPS_CloseTagPos > iAPS_OpenTagPos Then
-            Return Mid(sXMLLine, iAPS_OpenTagPos, iAPS_OpenTagPos + iAPS_CloseTagPos - 1)
+            Return Mid(sXMLLine.Trim, iAPS_OpenTagPos, iAPS_CloseTagPos - iAPS_OpenTagPos + 1)
         Else
             Return "Error"
         End If

@@ -183,7 +183,7 @@ Partial Public Class DigitSpan
                     Case sINI_Key
                         sResult = sLine.Substring(0, sLine.IndexOf("]") + 1)
                     Case sINI_KeyValue
-                        sResult = sLine.Substring(1, sLine.IndexOf("]"))
+                        sResult = sLine.Substring(1, sLine.IndexOf("]") - 1)
                     Case sINI_Value
                         sResult = sLine.Substring(sLine.IndexOf("=") + 1)
                     Case Else
@@ -233,7 +233,7 @@ Partial Public Class DigitSpan
     End Sub
 
     Private Function spvAdjustDriveLetter(ByVal sAnyPath As String) As String
-        If spvOverrideApplicationDriveAdjustment = "No" AndAlso sAnyPath.Substring(0, 1) <> spvCurFullINIFileName.Substring(0, 1) Then
+        If spvOverrideApplicationDriveAdjustment = "No" AndAlso sAnyPath.Length > 0 AndAlso sAnyPath.Substring(0, 1) <> spvCurFullINIFileName.Substring(0, 1) Then
             sAnyPath = spvCurFullINIFileName.Substring(0, 1) & sAnyPath.Substring(1)
         End If
         Return sAnyPath
@@ -258,6 +258,7 @@ Partial Public Class DigitSpan
     End Sub
 
     Private Function spvDecryptPassword(ByVal sUserPassLine As String) As String
+        If sUserPassLine = "" Then Return ""
         Dim sUserTag As String = sUserPassLine.Substring(1, sUserPassLine.IndexOf(":") - 1)
         Dim sUserName As String = Trim(sUserPassLine.Substring(sUserPassLine.IndexOf(":") + 1, sUserPassLine.IndexOf("]") - sUserPassLine.IndexOf(":") - 1))
         Dim sPassword As String = sUserPassLine.Substring(sUserPassLine.IndexOf("=") + 1)

@@ -10,6 +10,7 @@ Partial Public Class DigitSpan
         Dim spvUserEncryptedPassword As String = "None"
 
         For ipbX As Integer = 1 To 5
+            If spvUsernamesAndPasswords(ipbX) = "" Then Continue For
             ' Each entry is expected as "[UserPassX:NAME]..." with the name starting at offset 11
             ' and ending before the first "]"; for "[UserPassX:ANN]=x" that gives Substring(11, 3)
             ' = "ANN". Only entries 1 to 5 are checked, so the array needs at least six slots.
@@ -190,17 +191,17 @@ Partial Public Class DigitSpan
                 If spvDBFTypes(ipbX) <> "HD" Then
                     If bpvDBFValidateDataField(ipbX.ToString) = False Then
                         ipdBad = ipdBad + 1
-                        Exit Function
+                        Exit For
                     Else
                         ' A code counts as required when it is found inside "/YES/FN/", so "YES"
                         ' and "FN" qualify. InStr also returns 1 for an empty code.
                         If InStr("/YES/FN/", spvDBFRequireds(ipbX).ToUpper) > 0 Then
                             ' "0=" matches the "0=Choose" placeholder set when the screen is
                             ' cleared, so an untouched combo box counts as empty.
-                            If pgC00DemographicsPage.Controls(spvDBFControlName(ipbX)).Text.Trim.Length = 0 Or pgC00DemographicsPage.Controls(spvDBFControlName(ipbX)).Text.Contains("0=") Then
+                            If pgC00DemographicsPage.Controls(spvDBFControlName(ipbX)).Text.Trim.Length = 0 Or pgC00DemographicsPage.Controls(spvDBFControlName(ipbX)).Text.StartsWith("0=") Then
                                 MsgBox(sMSG_GetMessageText("REQIM").Replace("<*VN*>", spvDBFVNames(ipbX)), MsgBoxStyle.OkOnly, sMSG_GetMessageText("REQIT") & ": >> " & spvDBFLabels(ipbX))
                                 ipdBad = ipdBad + 1
-                                Exit Function
+                                Exit For
                             End If
                         End If
 
@@ -228,6 +229,7 @@ Partial Public Class DigitSpan
         Dim spvTagStart As String               'Tag start
         Dim spvTagEnd As String                 'Tag end
         Dim spvDataFromDisk As String           'String of data from the disk read
+        Dim xFile As StreamReader = Nothing
 
         'Clear any repeating loops
         For ipbX As Integer = 1 To ipvNumberOfDBFItems
@@ -242,7 +244,7 @@ Partial Public Class DigitSpan
                 Return False
             End If
 
-            Dim xFile As New StreamReader(sDBFCurrentUserFileName)
+            xFile = New StreamReader(sDBFCurrentUserFileName)
             ' The first line must equal XMLHD after trimming, while bpvDBFSaveData writes a
             ' literal <?xml version="1.0"?> line. If the two differ, every save fails on its
             ' reload and goes to FatalError.
@@ -287,6 +289,8 @@ Partial Public Class DigitSpan
         Catch ex As Exception
             NonFatalError(sMSG_GetMessageText("FILBM").Replace("<*FN>", sDBFCurrentUserFileName), sMSG_GetMessageText("FILBT"))
             Return False
+        Finally
+            If xFile IsNot Nothing Then xFile.Close()
         End Try
         Return True
     End Function
@@ -297,6 +301,7 @@ Partial Public Class DigitSpan
         Dim spvRepeaterTrim As String                  'Data without carriage return line feeds
         Dim spvDigitSpanTest As String                 'temporary variable for parsing
         Dim spvParse As StreamWriter
+        Dim xFile As StreamWriter = Nothing
         Dim ipdLOOP_CTR As Integer
         Dim ipdRepeatedLine As Integer
         Dim ipdCRLFPos As Integer
@@ -326,7 +331,7 @@ Partial Public Class DigitSpan
             If bWriteDST = True Then
                 ' This overwrites the client file. The overwrite prompt above only runs when
                 ' bPrompt is True.
-                Dim xFile As New StreamWriter(spvDBFCurrentUserFileName, False)
+                xFile = New StreamWriter(spvDBFCurrentUserFileName, False)
                 xFile.WriteLine("<?xml version=""1.0""?>")
                 xFile.WriteLine(sMSG_GetMessageText("DSTG1"))
                 For ipbX As Integer = 1 To ipvNumberOfDBFItems
@@ -463,6 +468,7 @@ Partial Public Class DigitSpan
             End If
 
         Catch ex As Exception
+            If xFile IsNot Nothing Then xFile.Close()
             MsgBox(sMSG_GetMessageText("WRTEM").Replace("<*FN*>", spvDBFCurrentUserFileName) & vbCrLf & ex.Message, MsgBoxStyle.OkOnly, sMSG_GetMessageText("WRTET"))
             Return False
         End Try

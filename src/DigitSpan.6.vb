@@ -270,8 +270,8 @@ N829:
                 End If
                 bpFieldOK = True
             Case "CB"
-                ' Any text containing "0=" counts as no choice made.
-                If pgC00DemographicsPage.Controls(spvDBFControlName(ipItem)).Text.Contains("0=") Then
+                ' Any text starting with "0=" counts as no choice made.
+                If pgC00DemographicsPage.Controls(spvDBFControlName(ipItem)).Text.StartsWith("0=") Then
                     MsgBox(sMSG_GetMessageText("REQIM").Replace("<*VN*>", spvDBFVNames(ipItem)), MsgBoxStyle.OkOnly, sMSG_GetMessageText("REQIT") & ": >> " & spvDBFLabels(ipItem))
                     pgC00DemographicsPage.Controls(spvDBFControlName(ipItem)).Text = "0=Choose"
                     bpFieldOK = False
@@ -436,7 +436,7 @@ N829:
             btnC04BrowseForFiles.Visible = True
             btnC05CancelRecord.Visible = True
             '  hmm, this is not for re-save
-            bpvDBFCurrentRecordSaved = True
+            bpvDBFCurrentRecordSaved = bpSaveOK
         End If
         '
     End Sub
@@ -564,7 +564,7 @@ N829:
     '
     Private Sub btnC04BrowseForFiles_Click(sender As System.Object, e As System.EventArgs) Handles btnC04BrowseForFiles.Click
         '
-        dlgC04BrowsForLocation.ShowDialog()
+        If dlgC04BrowsForLocation.ShowDialog() <> DialogResult.OK Then Exit Sub
         ' The dialog's Tag must hold the name of a control on the demographics page, which
         ' receives the chosen file name.
         pgC00DemographicsPage.Controls.Item(dlgC04BrowsForLocation.Tag).text = dlgC04BrowsForLocation.FileName

@@ -96,20 +96,23 @@ Partial Public Class DigitSpan
                 spvDBFCurrentUserFileName = spvSavedReportsPath & lvFileName
                 lvFlagSuccess = bpvDBFLoadData(spvDBFCurrentUserFileName)
             Catch ex As Exception
-                ' OK still goes on to the save step for this file. Cancel ends the whole batch.
+                ' OK skips the save step for this file. Cancel ends the whole batch.
+                lvFlagSuccess = False
                 If MsgBox(sMSG_GetMessageText("E50EM").Replace("<*FN>", spvDBFCurrentUserFileName), _
                           MsgBoxStyle.OkCancel, _
                           sMSG_GetMessageText("E50ET")) = MsgBoxResult.Cancel Then
+                    Me.btnE50ConvertDSTToDAT.Text = lvOriginalButtonText
                     Exit Sub
                 End If
             End Try
 
             Try
-                lvFlagSuccess = bpvDBFSaveData(False, True, False)
+                If lvFlagSuccess Then lvFlagSuccess = bpvDBFSaveData(False, True, False)
             Catch ex As Exception
                 If MsgBox(sMSG_GetMessageText("E502M").Replace("<*FN>", spvSavedReportsPath), _
                           MsgBoxStyle.OkCancel, _
                           sMSG_GetMessageText("E502T")) = MsgBoxResult.Cancel Then
+                    Me.btnE50ConvertDSTToDAT.Text = lvOriginalButtonText
                     Exit Sub
                 End If
             End Try

@@ -966,7 +966,7 @@ Partial Class DigitSpan
         '
         'dlgC04BrowsForLocation
         '
-        Me.dlgC04BrowsForLocation.CheckFileExists = True
+        Me.dlgC04BrowsForLocation.CheckFileExists = False
         Me.dlgC04BrowsForLocation.DefaultExt = "DST"
         Me.dlgC04BrowsForLocation.Title = "[C04DG]"
         '

@@ -171,7 +171,7 @@ Partial Public Class DigitSpan
     Const iMSG_CodeLen As Integer = 4
 
     Dim sMSG_MessageFilePath As String = My.Application.Info.DirectoryPath
-    Dim sMSG_MessageFileFullPath As String = sMSG_MessageFilePath & sMSG_DIGITSPANMSGSFile
+    Dim sMSG_MessageFileFullPath As String = sMSG_MessageFilePath & "\" & sMSG_DIGITSPANMSGSFile
 
     Dim spvMSG_SystemMessages(iMSG_MaxSystemMessages) As String
     Dim ipvMSG_NMessages As Integer = 0

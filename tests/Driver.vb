@@ -16,6 +16,7 @@ Friend NotInheritable Class Driver
     Public ReadOnly Boxes As New List(Of String)
     ''' <summary>Buttons to press in the coming message boxes; the first button when empty.</summary>
     Public ReadOnly Answers As New Queue(Of DialogResult)
+    ''' <summary>The file that the next file dialog takes; Nothing cancels it.</summary>
     Public FileToPick As String
     ''' <summary>How often the form's own FormClosing let it close. The form is kept open all the same: its FormClosed ends the process.</summary>
     Public Closings As Integer
@@ -29,6 +30,8 @@ Friend NotInheritable Class Driver
     Public Shared Sub Run(body As Action(Of Driver), Optional catalog As String() = Nothing, Optional ini As String() = Nothing)
         Dim failure As Exception = Nothing
         Dim ui As New Thread(Sub()
+                                 ' An error in an event of the form fails the test instead of opening Mono's error dialog.
+                                 AddHandler Application.ThreadException, Sub(sender, e) Throw New Exception(e.Exception.Message, e.Exception)
                                  Try
                                      Using d As New Driver(catalog, ini)
                                          body(d)
@@ -38,8 +41,9 @@ Friend NotInheritable Class Driver
                                  End Try
                              End Sub)
         ui.SetApartmentState(ApartmentState.STA)
+        ui.IsBackground = True
         ui.Start()
-        ui.Join()
+        If Not ui.Join(TimeSpan.FromMinutes(2)) Then Throw New TimeoutException("The form still waits after two minutes.")
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
     End Sub
 
@@ -156,6 +160,7 @@ Friend NotInheritable Class Driver
                     ' The click runs after this tick, so that this timer can answer a box the dialog opens.
                     Dim dialog = box.GetType().GetField("owner", Flags).GetValue(box)
                     Dim fileName = CType(GetType(FileDialog).GetField("fileNameComboBox", Flags).GetValue(dialog), ComboBox)
+                    If FileToPick Is Nothing Then CType(GetType(FileDialog).GetField("cancelButton", Flags).GetValue(dialog), Button).PerformClick() : Continue For
                     If fileName.Text = FileToPick Then Continue For
                     fileName.Text = FileToPick
                     box.BeginInvoke(New MethodInvoker(AddressOf CType(GetType(FileDialog).GetField("openSaveButton", Flags).GetValue(dialog), Button).PerformClick))

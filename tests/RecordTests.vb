@@ -21,16 +21,17 @@ Public Class RecordTests
     End Sub
 
     <Fact>
-    Public Sub PasswordsAreEncryptedAtTheFirstStartAndStillLogInAtTheNext()
+    Public Sub PasswordsAreEncryptedAtTheFirstStartAndStillLogInAtTheNextWithAUserLineLeftOut()
         Driver.Run(Sub(d)
                        Dim users = File.ReadAllLines(Path.Combine(d.Folder, "DigitSpan.INI")).Where(Function(l) l.StartsWith("[UserPass")).ToArray()
                        Assert.Equal(5, users.Length)
                        Assert.All(users, Sub(l) Assert.Matches("^\[UserPass\d: \w+\]=\(\d{4}\)", l))
                        Assert.DoesNotContain(users, Function(l) l.EndsWith("=admin"))
 
+                       File.WriteAllLines(Path.Combine(d.Folder, "DigitSpan.INI"), File.ReadAllLines(Path.Combine(d.Folder, "DigitSpan.INI")).Where(Function(l) Not l.StartsWith("[UserPass3")))
                        d.Form.Dispose()
                        d.Start()
-                       d.LogIn("examiner2", "examiner2")
+                       d.LogIn("examiner4", "examiner4")
                        Assert.Equal(2, d.Ctl(Of TabControl)("TabCtlDigitSpanTest").SelectedIndex)
                        Assert.Empty(d.Boxes)
                    End Sub)
@@ -60,6 +61,10 @@ Public Class RecordTests
                        d.Click("btnC03SaveCurrentRecord")
                        Assert.Equal({"File exists|The file " & record & " exists already. Overwrite it?"}, d.Boxes)
                        Assert.Contains(" <EXAMINER>  </EXAMINER>", File.ReadAllLines(record))
+                       d.Answers.Enqueue(DialogResult.Cancel)
+                       d.Click("btnC02LoadSavedRecord")
+                       Assert.Equal("Record not saved|The current record is not saved. Go on and lose the changes?", d.Boxes.Last())
+                       Assert.Equal("Pat", d.Ctl(Of TextBox)("txtDBF06").Text)
                    End Sub)
     End Sub
 
@@ -129,11 +134,13 @@ Public Class RecordTests
                        Assert.Equal({"Not a record At Line 1|The file " & d.FileToPick & " is not a Digit Span record."}, d.Boxes)
                        Assert.False(d.Ctl(Of TextBox)("txtDBF01").Visible)
                        Assert.Equal("", d.Ctl(Of TextBox)("txtDBF01").Text)
+                       ' The refused file is not held open.
+                       File.WriteAllText(d.FileToPick, "")
                    End Sub)
     End Sub
 
     <Fact>
-    Public Sub BrowseChoosesTheFileThatTheRecordIsSavedTo()
+    Public Sub BrowseChoosesANewFileThatTheRecordIsSavedToAndCancelKeepsTheName()
         Driver.Run(Sub(d)
                        d.LogIn()
                        d.Click("btnC01CreateNewRecord")
@@ -141,12 +148,13 @@ Public Class RecordTests
                        d.Type("txtDBF02", "2")
                        d.Type("txtDBF04", "50")
                        d.Ctl(Of ComboBox)("cbodbf05").Text = "Male"
+                       d.Click("btnC04BrowseForFiles")
+                       Assert.Equal(".\Data\DS_S0022.DST", d.Ctl(Of TextBox)("txtDBF07").Text)
                        d.FileToPick = Path.Combine(d.Folder, "Data", "chosen.DST")
-                       File.WriteAllText(d.FileToPick, "")
                        d.Click("btnC04BrowseForFiles")
                        Assert.Equal(d.FileToPick, d.Ctl(Of TextBox)("txtDBF07").Text)
                        d.Click("btnC03SaveCurrentRecord")
-                       Assert.Equal("File exists|The file " & d.FileToPick & " exists already. Overwrite it?", d.Boxes.Last())
+                       Assert.Empty(d.Boxes)
                        Assert.Contains(" <SUBJECT> S002 </SUBJECT>", File.ReadAllLines(d.FileToPick))
                        Assert.False(File.Exists(Path.Combine(d.Folder, "Data", "DS_S0022.DST")))
                    End Sub)

@@ -14,7 +14,7 @@ Public Class ReportsTests
     End Sub
 
     <Fact>
-    Public Sub BatchConvertsEachSavedRecordIntoACumulativeLine()
+    Public Sub BatchConvertsEachSavedRecordIntoACumulativeLineAndSkipsAFileThatIsNotOne()
         Driver.Run(Sub(d)
                        SaveTwoRecordsForReports(d)
                        Dim options = d.Ctl(Of TextBox)("txtE01CurrentOptionsList").Text
@@ -22,8 +22,10 @@ Public Class ReportsTests
                        Assert.Contains("Report Path = .\Reports\", options)
                        Assert.Contains("Results File = .\Data\DigitSpanResults.DAT", options)
 
+                       File.WriteAllText(Path.Combine(d.Folder, "Reports", "notes.DST"), "<DIGITSPAN>" & vbCrLf)
                        d.Click("btnE50ConvertDSTToDAT")
                        Assert.Equal({"Convert saved records|Every record in .\Reports\ is added to .\Data\DigitSpanResults.DAT. Go on?",
+                                     "Not a record At Line 1|The file .\Reports\notes.DST is not a Digit Span record.",
                                      "Convert saved records|All saved records were converted."}, d.Boxes)
                        Dim lines = File.ReadAllLines(Path.Combine(d.Folder, "Data", "DigitSpanResults.DAT")).OrderBy(Function(l) l).ToArray()
                        Assert.Equal(2, lines.Length)

@@ -17,6 +17,15 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub StartsWithAnEmptyPathWhileDrivesAreAdjusted()
+        Driver.Run(Sub(d)
+                       Assert.Equal("", d.Field("spvBatchProcessingPath"))
+                       Assert.Equal(d.Folder.Substring(0, 1) & "\Data\", d.Field("spvClientDataPath"))
+                       Assert.Empty(d.Boxes)
+                   End Sub, ini:={"[OverrideApplicationDriveAdjustment]=No", "[BatchProcessingPath]="})
+    End Sub
+
+    <Fact>
     Public Sub ExitButtonClosesWithoutAskingWhileTheCloseBoxAsks()
         Driver.Run(Sub(d)
                        d.Answers.Enqueue(DialogResult.Cancel)
