@@ -214,8 +214,7 @@ Partial Public Class DigitSpan
                         Next iCharacter
 
                         ' Adds up the keypad wait time in milliseconds for the result record. It
-                        ' counts only the sleeps in the loop below, one ipvcMAXDBFItems step per
-                        ' pass.
+                        ' counts only the sleeps in the loop below, 100 ms per pass.
                         iMsWaittimeForCreatingItemDeliveryName = 0     'SAFELY INITIALIZE THE ERROR LOOP COUNTER
 
                         'THIS IS THE FUNCTIONAL CONSTRUCT IN EACH TRIED LOOP THAT WAITS FOR A KEYBOARD RETURN
@@ -248,12 +247,12 @@ Partial Public Class DigitSpan
                             Application.DoEvents()                              'DON'T LET LOOP RUN WITHOUT CHECKING CONSTANTLY PAUSING AND CHECKING KBD ENTRIES
 
                             ' This sleep keeps the loop from spinning. Each pass counts as
-                            ' ipvcMAXDBFItems milliseconds toward the recorded wait.
-                            System.Threading.Thread.Sleep(ipvcMAXDBFItems)
+                            ' 100 milliseconds toward the recorded wait.
+                            System.Threading.Thread.Sleep(100)
 
                             iLoopCounterForUsedToManageErrorsManualWaits += 1
 
-                            iMsWaittimeForCreatingItemDeliveryName += ipvcMAXDBFItems
+                            iMsWaittimeForCreatingItemDeliveryName += 100
 
                             ' After iErrorLoopMessageMax passes without an answer the prompt
                             ' appears. The counter then resets, so the prompt repeats for as long
@@ -382,7 +381,7 @@ Partial Public Class DigitSpan
                             '==============================================================================================
                             bpbWaitingForNextButtonClick = True                 'STOPS A LOOP
                             While bpbWaitingForNextButtonClick                  'RUN THIS LITTLE LOOP AS A "DO....UNTIL" TILL IT GETS TO "FALSE" FROM ABOVE
-                                Call Thread.Sleep(ipvcMAXDBFItems)
+                                Call Thread.Sleep(100)
                                 My.Application.DoEvents()
                             End While
                             txtD01InstructionsPanel.Visible = False
@@ -426,7 +425,7 @@ Partial Public Class DigitSpan
                             '==============================================================================================
                             bpbWaitingForNextButtonClick = True                 'STOPS A LOOP
                             While bpbWaitingForNextButtonClick                  'RUN THIS LITTLE LOOP AS A "DO....UNTIL" TILL IT GETS TO "FALSE" FROM ABOVE
-                                Call Thread.Sleep(ipvcMAXDBFItems)
+                                Call Thread.Sleep(100)
                                 My.Application.DoEvents()
                             End While
                             txtD01InstructionsPanel.Visible = False
@@ -471,7 +470,7 @@ Partial Public Class DigitSpan
                             '==============================================================================================
                             bpbWaitingForNextButtonClick = True                 'STOPS A LOOP
                             While bpbWaitingForNextButtonClick                  'RUN THIS LITTLE LOOP AS A "DO....UNTIL" TILL IT GETS TO "FALSE" FROM ABOVE
-                                Call Thread.Sleep(ipvcMAXDBFItems)
+                                Call Thread.Sleep(100)
                                 My.Application.DoEvents()
                             End While
                             txtD01InstructionsPanel.Visible = False
@@ -523,7 +522,7 @@ Partial Public Class DigitSpan
         '==============================================================================================
         bpbWaitingForNextButtonClick = True                 'STOPS A LOOP
         While bpbWaitingForNextButtonClick                  'RUN THIS LITTLE LOOP AS A "DO....UNTIL" TILL IT GETS TO "FALSE" FROM ABOVE
-            Call Thread.Sleep(ipvcMAXDBFItems)
+            Call Thread.Sleep(100)
             My.Application.DoEvents()
         End While
         txtD01InstructionsPanel.Visible = False

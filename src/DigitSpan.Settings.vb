@@ -300,7 +300,7 @@ Partial Public Class DigitSpan
                     If sLine.Contains(spvcMSGs) Then
                         bInMessage = True
                         ipvMSG_NMessages += 1
-                        If ipvMSG_NMessages < 1000 Then
+                        If ipvMSG_NMessages < iMSG_MaxSystemMessages Then
                             sLine = sLine.Replace(spvcMSGs, "").Trim()
                             spvMSG_SystemMessages(ipvMSG_NMessages) = sLine
                         Else
@@ -345,7 +345,7 @@ Partial Public Class DigitSpan
                 Me.Text = "D I G I - S P A N"
                 TabCtlDigitSpanTest.Tag = 0
             Case 1
-                If epvDBFCurrentContext >= 1 Then
+                If epvDBFCurrentContext >= ipvDBFCurrentContext.ipvDBF_1_LoggedInToProgram Then
                     TabCtlDigitSpanTest.SelectedIndex = CInt(TabCtlDigitSpanTest.Tag)
                     Exit Sub
                 End If
@@ -354,7 +354,7 @@ Partial Public Class DigitSpan
                 Me.Text = "D I G I - S P A N"
                 TabCtlDigitSpanTest.Tag = 1
             Case 2
-                If epvDBFCurrentContext < 1 Then
+                If epvDBFCurrentContext < ipvDBFCurrentContext.ipvDBF_1_LoggedInToProgram Then
                     TabCtlDigitSpanTest.SelectedIndex = 0
                     Exit Sub
                 End If
@@ -363,11 +363,11 @@ Partial Public Class DigitSpan
                 pgC00DemographicsPage.Controls("txtDBF01").Focus()
                 TabCtlDigitSpanTest.Tag = 2
             Case 3
-                If epvDBFCurrentContext < 3 Then
+                If epvDBFCurrentContext < ipvDBFCurrentContext.ipvDBF_3_NewRecordInCreation Then
                     TabCtlDigitSpanTest.SelectedIndex = CInt(TabCtlDigitSpanTest.Tag)
                     Exit Sub
                 End If
-                If epvDBFCurrentContext < 6 And epvDBFCurrentContext > 2 Then
+                If epvDBFCurrentContext < ipvDBFCurrentContext.ipvDBF_6_WaitingForTestStart And epvDBFCurrentContext > ipvDBFCurrentContext.ipvDBF_2_OnOptionsScreen Then
                     MsgBox(sMSG_GetMessageText("NOTSM"), MsgBoxStyle.Critical, sMSG_GetMessageText("NOTST"))
                     TabCtlDigitSpanTest.SelectedIndex = CInt(TabCtlDigitSpanTest.Tag)
                     Exit Sub
@@ -407,7 +407,7 @@ Partial Public Class DigitSpan
                 epvDBFCurrentContext = ipvDBFCurrentContext.ipvDBF_7_GivingTest
                 AdministerDigiSpanTest()
             Case 4
-                If epvDBFCurrentContext < 1 Or epvDBFCurrentContext = ipvDBFCurrentContext.ipvDBF_3_NewRecordInCreation Or epvDBFCurrentContext = ipvDBFCurrentContext.ipvDBF_4_EditingOnScreen Or epvDBFCurrentContext = ipvDBFCurrentContext.ipvDBF_5_SavingRecord Then
+                If epvDBFCurrentContext < ipvDBFCurrentContext.ipvDBF_1_LoggedInToProgram Or epvDBFCurrentContext = ipvDBFCurrentContext.ipvDBF_3_NewRecordInCreation Or epvDBFCurrentContext = ipvDBFCurrentContext.ipvDBF_4_EditingOnScreen Or epvDBFCurrentContext = ipvDBFCurrentContext.ipvDBF_5_SavingRecord Then
                     TabCtlDigitSpanTest.SelectedIndex = CInt(TabCtlDigitSpanTest.Tag)
                     Exit Sub
                 End If
