@@ -19,8 +19,6 @@ Partial Public Class DigitSpan
         '   LOOPS. THE HEADER COMMENTS BELOW DOCUMENT THE USE OF THE VARIABLES.
 
         Dim iIPV_Strings_Loop_Index_Length As Integer   'NUMBER OF INSTRUCTION LINES TO DISPLAY
-        Dim bpbNoneIMmediateOrDelayedHasBeenSetToOrdered As Boolean
-        Dim bpbWordHasBeenTriedInErrorLoop As Boolean
         ' Only two setups are distinct here: iteration 1 uses the LS keys and shows instruction
         ' screens, and every later iteration uses the RS keys and can end early.
         Dim iNumOfPasses As Integer = 2    'HOLDS THE NUMBER OF NONE/IMMEDIATE/DELAYED CONDITIONS RUN IN EACH PASS
@@ -53,10 +51,8 @@ Partial Public Class DigitSpan
         Dim sNextTextLookupString As String
         Dim sWordItemToRecite As String
         Dim sWordItemCategory As String         'THE CORRECT RESPONSE
-        Dim sWordItemToSaid As String
         Dim sWordItemAnswer As String
         Dim sResultString As String
-        Dim bpbDBFSavedRecordAlready As Boolean
         Dim dtAfterControlStarted As DateTime
         Dim dtBeforeControlStarted As DateTime
         Dim dtsResponseTimeCaptureDuration As TimeSpan
@@ -65,13 +61,13 @@ Partial Public Class DigitSpan
 
         'GIVE THEM PROPER INITIAL VALUES
 
-        iErrorLoopMessageMax = CInt(Val(sMSG_GetMessageText("IDLET")))
+        iErrorLoopMessageMax = Val(sMSG_GetMessageText("IDLET"))
         iTrialCounter = 0
         objVoice = CreateObject("SAPI.SPVoice")
 
         'THE SIZE OF THE FONT IN THE INSTRUCTIONS PANEL IS KEY FORM ANY LINE-BY-LINE SETTING OF HEIGHT
 
-        iInstructionsPanelDefaultFontHeight = CInt(txtD01InstructionsPanel.Font.Height * 1.25)
+        iInstructionsPanelDefaultFontHeight = txtD01InstructionsPanel.Font.Height * 1.25
         'YOU NEED TO SET 'KEYPREVIEW FOR MANY OF THE CUSTOM SUBROUTINES
 
         Me.KeyPreview = True
@@ -82,21 +78,21 @@ Partial Public Class DigitSpan
 
         ' If NTEST does not start with a number, Val gives 0, no pass runs, and the test goes
         ' straight to the closing screen.
-        iNUMBER_OF_PASSES = CInt(Val(sMSG_GetMessageText("NTEST")))
+        iNUMBER_OF_PASSES = Val(sMSG_GetMessageText("NTEST"))
         gbD05Keyboard.Visible = False
         txtD01InstructionsPanel.Visible = False
         btnD01StartTestV2.Visible = False
         lblD20SingleDigit.Visible = False
         ' Centers the digit label on the test page. A page width of 800 and a label width of 100
         ' give Left = 350.
-        lblD20SingleDigit.Left = CInt((pgD00DigitSpanTest.Width / 2) - (lblD20SingleDigit.Width / 2))
-        lblD20SingleDigit.Top = CInt((pgD00DigitSpanTest.Height / 2) - (lblD20SingleDigit.Height / 2))
+        lblD20SingleDigit.Left = (pgD00DigitSpanTest.Width / 2) - (lblD20SingleDigit.Width / 2)
+        lblD20SingleDigit.Top = (pgD00DigitSpanTest.Height / 2) - (lblD20SingleDigit.Height / 2)
 
         ' DINTR sets both the timer interval and the sleeps. It must be at least 1, because a
         ' timer interval below 1 is rejected.
-        iIntertrialTime = CInt(Val(sMSG_GetMessageText("DINTR")))
-        iRecitationTime = CInt(Val(sMSG_GetMessageText("DELAY")))    'MILLISECOND DELAY ON SERIAL PRONOUNCATION
-        iSAPISpeakerSpeed = CInt(Val(sMSG_GetMessageText("WAITS")))  'SAPI-based speaking time for a digit
+        iIntertrialTime = Val(sMSG_GetMessageText("DINTR"))
+        iRecitationTime = Val(sMSG_GetMessageText("DELAY"))    'MILLISECOND DELAY ON SERIAL PRONOUNCATION
+        iSAPISpeakerSpeed = Val(sMSG_GetMessageText("WAITS"))  'SAPI-based speaking time for a digit
 
         ' These three flags are true only for exactly "YES" in upper case. The spoken-instruction
         ' check further down upper-cases its value first.
@@ -113,8 +109,6 @@ Partial Public Class DigitSpan
             ProcessScreenButtonPairs(Format(iPassInt, "0") & "H")
             txtD01InstructionsPanel.Visible = False
             btnD01StartTestV2.Visible = False
-            bpbNoneIMmediateOrDelayedHasBeenSetToOrdered = True  'INITIALIZE THE MAIN FLAG THAT CONTROLS LOOP TO FOR DONE
-            bpbWordHasBeenTriedInErrorLoop = False    'FLAG FOR ERROR RUNNING ENDED
 
             For iLoopForNoneIMmediateOrDelayedExecutions = 1 To iNumOfPasses 'NONE, IMM, DEL  TRIES
                 'SETUP VARIABLES FOR NONE, IMMEDIATE RECALL AND DELAYED RECALL EXECUTIONS
@@ -122,11 +116,11 @@ Partial Public Class DigitSpan
                 If iLoopForNoneIMmediateOrDelayedExecutions = 1 Then  'NONE TASK
                     ' Only the first character of each setting is read, so spans and trials per
                     ' span range from 0 to 9. A value of 0 skips the loop entirely.
-                    iLongestItemSeen = CInt(Val(Strings.Left(sMSG_GetMessageText(Format(iPassInt, "0") & "LSNI"), 1)))
-                    iMinimumNumberOfTrialsBeforeTestEndsOnError = CInt(Val(Strings.Left(sMSG_GetMessageText(Format(iPassInt, "0") & "LSNT"), 1)))
+                    iLongestItemSeen = Val(Strings.Left(sMSG_GetMessageText(Format(iPassInt, "0") & "LSNI"), 1))
+                    iMinimumNumberOfTrialsBeforeTestEndsOnError = Val(Strings.Left(sMSG_GetMessageText(Format(iPassInt, "0") & "LSNT"), 1))
                 Else
-                    iLongestItemSeen = CInt(Val(Strings.Left(sMSG_GetMessageText(Format(iPassInt, "0") & "RSNI"), 1)))
-                    iMinimumNumberOfTrialsBeforeTestEndsOnError = CInt(Val(Strings.Left(sMSG_GetMessageText(Format(iPassInt, "0") & "RSNT"), 1)))
+                    iLongestItemSeen = Val(Strings.Left(sMSG_GetMessageText(Format(iPassInt, "0") & "RSNI"), 1))
+                    iMinimumNumberOfTrialsBeforeTestEndsOnError = Val(Strings.Left(sMSG_GetMessageText(Format(iPassInt, "0") & "RSNT"), 1))
                 End If
 
                 ' This runs at the start of every condition, so the pass-level miss tally keeps
@@ -162,7 +156,6 @@ Partial Public Class DigitSpan
                         ' the expected answer, "472".
                         sWordItemToRecite = Trim(Strings.Left(sNextTextLookupString, InStr(sNextTextLookupString, "|") - 1))
                         sWordItemCategory = Trim(Mid(sNextTextLookupString, InStr(sNextTextLookupString, "|") + 1))
-                        sWordItemToSaid = ""
                         'RUN THE INTERTRIAL INTERVAL
                         lblD20SingleDigit.Visible = False
                         Call Thread.Sleep(iIntertrialTime)
@@ -315,10 +308,9 @@ Partial Public Class DigitSpan
 
                         'GET THE TIME TO SAVE THE DATA - THIS SHOULD BE FAST
                         dtAfterControlStarted = Now
-                        bpbDBFSavedRecordAlready = False
                         ' The save is timed so that its duration can be taken out of the
                         ' intertrial pause below.
-                        bpbDBFSavedRecordAlready = bpvDBFSaveData(False, False, True)
+                        bpvDBFSaveData(False, False, True)
                         dtBeforeControlStarted = Now
                         dtsResponseTimeCaptureDuration = dtBeforeControlStarted.Subtract(dtAfterControlStarted)
 
@@ -326,7 +318,7 @@ Partial Public Class DigitSpan
                         ' The pause left after the save: with DINTR 1000 and a 150 ms save, the
                         ' code sleeps 850 ms. If the save took longer than DINTR, it does not
                         ' sleep.
-                        iFirstPortOfLoopToMaxDigitSpanAllowedMilliseconds = CInt(iIntertrialTime - dtsResponseTimeCaptureDuration.TotalMilliseconds)
+                        iFirstPortOfLoopToMaxDigitSpanAllowedMilliseconds = iIntertrialTime - dtsResponseTimeCaptureDuration.TotalMilliseconds
                         If iFirstPortOfLoopToMaxDigitSpanAllowedMilliseconds > 0 Then
                             Call Thread.Sleep(iFirstPortOfLoopToMaxDigitSpanAllowedMilliseconds)
                         End If
@@ -338,7 +330,7 @@ Partial Public Class DigitSpan
                             ' the first character of "1LC30" gives the line count (0 to 9). The
                             ' lines come from "1LC31" onward, the button text from "1LC3B" and the
                             ' recording name from "1LC3S".
-                            iIPV_Strings_Loop_Index_Length = CInt(Val(Strings.Left(sMSG_GetMessageText(Format(iPassInt, "0") & "LC" & Format(iIntegerWordsAtThisLongItemSeen, "0") & "0"), 1)))            'GETS TOTAL NUMBER OF LINES TO DISPLAY
+                            iIPV_Strings_Loop_Index_Length = Val(Strings.Left(sMSG_GetMessageText(Format(iPassInt, "0") & "LC" & Format(iIntegerWordsAtThisLongItemSeen, "0") & "0"), 1))            'GETS TOTAL NUMBER OF LINES TO DISPLAY
                             ' Four lines at a spaced height of 20 make the panel 80 pixels high.
                             txtD01InstructionsPanel.Height = (iIPV_Strings_Loop_Index_Length * iInstructionsPanelDefaultFontHeight)
                             txtD01InstructionsPanel.Text = ""
@@ -356,7 +348,7 @@ Partial Public Class DigitSpan
                             btnD01StartTestV2.Enabled = True
                             ' Places the button just below the panel, with a gap of 5% of its
                             ' height. A Top of 50 and a height of 80 give 134.
-                            btnD01StartTestV2.Top = CInt(txtD01InstructionsPanel.Top + (txtD01InstructionsPanel.Height * 1.05))
+                            btnD01StartTestV2.Top = txtD01InstructionsPanel.Top + (txtD01InstructionsPanel.Height * 1.05)
                             ' The button stays hidden while the instruction recording plays and is
                             ' shown again only after playback.
                             btnD01StartTestV2.Visible = False
@@ -393,7 +385,7 @@ Partial Public Class DigitSpan
                         If iLoopForNoneIMmediateOrDelayedExecutions = 1 And Not bMisspelled Then
                             ' Same layout as the correct-answer screen, read from the "LI" keys,
                             ' for example "1LI30" for the line count.
-                            iIPV_Strings_Loop_Index_Length = CInt(Val(Strings.Left(sMSG_GetMessageText(Format(iPassInt, "0") & "LI" & Format(iIntegerWordsAtThisLongItemSeen, "0") & "0"), 1)))            'GETS TOTAL NUMBER OF LINES TO DISPLAY
+                            iIPV_Strings_Loop_Index_Length = Val(Strings.Left(sMSG_GetMessageText(Format(iPassInt, "0") & "LI" & Format(iIntegerWordsAtThisLongItemSeen, "0") & "0"), 1))            'GETS TOTAL NUMBER OF LINES TO DISPLAY
                             txtD01InstructionsPanel.Height = (iIPV_Strings_Loop_Index_Length * iInstructionsPanelDefaultFontHeight)
                             txtD01InstructionsPanel.Text = ""
                             For iDBF_Strings_Loop_Index = 1 To iIPV_Strings_Loop_Index_Length
@@ -408,7 +400,7 @@ Partial Public Class DigitSpan
                             txtD01InstructionsPanel.Visible = True
                             btnD01StartTestV2.Visible = True
                             btnD01StartTestV2.Enabled = True
-                            btnD01StartTestV2.Top = CInt(txtD01InstructionsPanel.Top + (txtD01InstructionsPanel.Height * 1.05))
+                            btnD01StartTestV2.Top = txtD01InstructionsPanel.Top + (txtD01InstructionsPanel.Height * 1.05)
                             btnD01StartTestV2.Visible = False
                             txtD01InstructionsPanel.Refresh()
 
@@ -438,7 +430,7 @@ Partial Public Class DigitSpan
                         If iLoopForNoneIMmediateOrDelayedExecutions = 1 And iIntegerWordsAtThisLongItemSeen < iLongestItemSeen Then
                             ' Runs after every trial at a span below the longest, not once per
                             ' span. Its keys are "LA", for example "1LA30".
-                            iIPV_Strings_Loop_Index_Length = CInt(Val(Strings.Left(sMSG_GetMessageText(Format(iPassInt, "0") & "LA" & Format(iIntegerWordsAtThisLongItemSeen, "0") & "0"), 1)))            'GETS TOTAL NUMBER OF LINES TO DISPLAY
+                            iIPV_Strings_Loop_Index_Length = Val(Strings.Left(sMSG_GetMessageText(Format(iPassInt, "0") & "LA" & Format(iIntegerWordsAtThisLongItemSeen, "0") & "0"), 1))            'GETS TOTAL NUMBER OF LINES TO DISPLAY
                             txtD01InstructionsPanel.Height = (iIPV_Strings_Loop_Index_Length * iInstructionsPanelDefaultFontHeight)
                             txtD01InstructionsPanel.Text = ""
                             For iDBF_Strings_Loop_Index = 1 To iIPV_Strings_Loop_Index_Length
@@ -453,7 +445,7 @@ Partial Public Class DigitSpan
                             txtD01InstructionsPanel.Visible = True
                             btnD01StartTestV2.Visible = True
                             btnD01StartTestV2.Enabled = True
-                            btnD01StartTestV2.Top = CInt(txtD01InstructionsPanel.Top + (txtD01InstructionsPanel.Height * 1.05))
+                            btnD01StartTestV2.Top = txtD01InstructionsPanel.Top + (txtD01InstructionsPanel.Height * 1.05)
                             btnD01StartTestV2.Visible = False
                             txtD01InstructionsPanel.Refresh()
 
@@ -506,7 +498,7 @@ Partial Public Class DigitSpan
         txtD01InstructionsPanel.Visible = True
         btnD01StartTestV2.Visible = True
         btnD01StartTestV2.Enabled = True
-        btnD01StartTestV2.Top = CInt(txtD01InstructionsPanel.Top + (txtD01InstructionsPanel.Height * 1.05))
+        btnD01StartTestV2.Top = txtD01InstructionsPanel.Top + (txtD01InstructionsPanel.Height * 1.05)
         btnD01StartTestV2.Visible = False
         txtD01InstructionsPanel.Refresh()
         If spvAlsoSpeakInstructions.ToUpper = "YES" Then
@@ -696,8 +688,7 @@ Partial Public Class DigitSpan
             End If
         End If
 
-        Dim bSuccessful As Boolean = False
-        bSuccessful = bpvDBFClearDemographicsScreen()
+        bpvDBFClearDemographicsScreen()
 
 
         ' Field indexes run from 1 to ipvNumberOfDBFItems.
@@ -719,68 +710,68 @@ Partial Public Class DigitSpan
     ''' combo box's Tag names the field to validate.
     ''' </summary>
     Private Sub cboDBF01_textupdate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboDBF01.TextUpdate
-        Dim bValidationResult As Boolean = bpvDBFValidateDataField(CStr(Me.cboDBF01.Tag))
+        bpvDBFValidateDataField(Me.cboDBF01.Tag)
         bpvDBFCurrentRecordSaved = False      'DISPLAY INDICATOR THAT CURRENT RECORD IS NOT YET SAVED TO STATIC MEMORY
     End Sub
 
     Private Sub cboDBF02_textupdate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboDBF02.TextUpdate
-        Dim bValidationResult As Boolean = bpvDBFValidateDataField(CStr(Me.cboDBF02.Tag))
+        bpvDBFValidateDataField(Me.cboDBF02.Tag)
         bpvDBFCurrentRecordSaved = False      'DISPLAY INDICATOR THAT CURRENT RECORD IS NOT YET SAVED TO STATIC MEMORY
     End Sub
 
     Private Sub cboDBF03_textupdate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboDBF03.TextUpdate
-        Dim bValidationResult As Boolean = bpvDBFValidateDataField(CStr(Me.cboDBF03.Tag))
+        bpvDBFValidateDataField(Me.cboDBF03.Tag)
         bpvDBFCurrentRecordSaved = False      'DISPLAY INDICATOR THAT CURRENT RECORD IS NOT YET SAVED TO STATIC MEMORY
 
     End Sub
 
     Private Sub cboDBF04_textupdate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboDBF04.TextUpdate
-        Dim bValidationResult As Boolean = bpvDBFValidateDataField(CStr(Me.cboDBF04.Tag))
+        bpvDBFValidateDataField(Me.cboDBF04.Tag)
         bpvDBFCurrentRecordSaved = False      'DISPLAY INDICATOR THAT CURRENT RECORD IS NOT YET SAVED TO STATIC MEMORY
     End Sub
 
     Private Sub cboDBF05_textupdate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbodbf05.TextUpdate
-        Dim bValidationResult As Boolean = bpvDBFValidateDataField(CStr(Me.cbodbf05.Tag))
+        bpvDBFValidateDataField(Me.cbodbf05.Tag)
         bpvDBFCurrentRecordSaved = False      'DISPLAY INDICATOR THAT CURRENT RECORD IS NOT YET SAVED TO STATIC MEMORY
     End Sub
 
     Private Sub cboDBF06_textupdate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboDBF06.TextUpdate
-        Dim bValidationResult As Boolean = bpvDBFValidateDataField(CStr(Me.cboDBF06.Tag))
+        bpvDBFValidateDataField(Me.cboDBF06.Tag)
         bpvDBFCurrentRecordSaved = False      'DISPLAY INDICATOR THAT CURRENT RECORD IS NOT YET SAVED TO STATIC MEMORY
     End Sub
 
     Private Sub cboDBF07_textupdate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboDBF07.TextUpdate
-        Dim bValidationResult As Boolean = bpvDBFValidateDataField(CStr(Me.cboDBF07.Tag))
+        bpvDBFValidateDataField(Me.cboDBF07.Tag)
         bpvDBFCurrentRecordSaved = False      'DISPLAY INDICATOR THAT CURRENT RECORD IS NOT YET SAVED TO STATIC MEMORY
     End Sub
 
     Private Sub cboDBF08_textupdate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboDBF08.TextUpdate
-        Dim bValidationResult As Boolean = bpvDBFValidateDataField(CStr(Me.cboDBF08.Tag))
+        bpvDBFValidateDataField(Me.cboDBF08.Tag)
         bpvDBFCurrentRecordSaved = False      'DISPLAY INDICATOR THAT CURRENT RECORD IS NOT YET SAVED TO STATIC MEMORY
     End Sub
 
     Private Sub cboDBF09_textupdate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboDBF09.TextUpdate
-        Dim bValidationResult As Boolean = bpvDBFValidateDataField(CStr(Me.cboDBF09.Tag))
+        bpvDBFValidateDataField(Me.cboDBF09.Tag)
         bpvDBFCurrentRecordSaved = False      'DISPLAY INDICATOR THAT CURRENT RECORD IS NOT YET SAVED TO STATIC MEMORY
     End Sub
 
     Private Sub cboDBF10_textupdate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboDBF10.TextUpdate
-        Dim bValidationResult As Boolean = bpvDBFValidateDataField(CStr(Me.cboDBF10.Tag))
+        bpvDBFValidateDataField(Me.cboDBF10.Tag)
         bpvDBFCurrentRecordSaved = False      'DISPLAY INDICATOR THAT CURRENT RECORD IS NOT YET SAVED TO STATIC MEMORY
     End Sub
 
     Private Sub cboDBF11_textupdate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboDBF11.TextUpdate
-        Dim bValidationResult As Boolean = bpvDBFValidateDataField(CStr(Me.cboDBF11.Tag))
+        bpvDBFValidateDataField(Me.cboDBF11.Tag)
         bpvDBFCurrentRecordSaved = False      'DISPLAY INDICATOR THAT CURRENT RECORD IS NOT YET SAVED TO STATIC MEMORY
     End Sub
 
     Private Sub cboDBF12_textupdate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboDBF12.TextUpdate
-        Dim bValidationResult As Boolean = bpvDBFValidateDataField(CStr(Me.cboDBF12.Tag))
+        bpvDBFValidateDataField(Me.cboDBF12.Tag)
         bpvDBFCurrentRecordSaved = False      'DISPLAY INDICATOR THAT CURRENT RECORD IS NOT YET SAVED TO STATIC MEMORY
     End Sub
 
     Private Sub cboDBF13_textupdate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboDBF13.TextUpdate
-        Dim bValidationResult As Boolean = bpvDBFValidateDataField(CStr(Me.cboDBF13.Tag))
+        bpvDBFValidateDataField(Me.cboDBF13.Tag)
         bpvDBFCurrentRecordSaved = False      'DISPLAY INDICATOR THAT CURRENT RECORD IS NOT YET SAVED TO STATIC MEMORY
     End Sub
 

@@ -19,39 +19,32 @@ Partial Public Class DigitSpan
     ''' the check returns.
     ''' </summary>
     Private Sub cboDBF14_textupdate(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboDBF14.TextUpdate
-        Dim lvFlagSuccess As Boolean
-        lvFlagSuccess = bpvDBFValidateDataField(cboDBF14.Tag)
+        bpvDBFValidateDataField(cboDBF14.Tag)
         bpvDBFCurrentRecordSaved = False
     End Sub
     Private Sub cboDBF15_textupdate(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbodbf15.TextUpdate
-        Dim lvFlagSuccess As Boolean
-        lvFlagSuccess = bpvDBFValidateDataField(cbodbf15.Tag)
+        bpvDBFValidateDataField(cbodbf15.Tag)
         bpvDBFCurrentRecordSaved = False
     End Sub
     Private Sub cboDBF16_textupdate(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboDBF16.TextUpdate
-        Dim lvFlagSuccess As Boolean
-        lvFlagSuccess = bpvDBFValidateDataField(cboDBF16.Tag)
+        bpvDBFValidateDataField(cboDBF16.Tag)
         bpvDBFCurrentRecordSaved = False
     End Sub
     Private Sub cboDBF17_textupdate(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboDBF17.TextUpdate
-        Dim lvFlagSuccess As Boolean
-        lvFlagSuccess = bpvDBFValidateDataField(cboDBF17.Tag)
+        bpvDBFValidateDataField(cboDBF17.Tag)
         bpvDBFCurrentRecordSaved = False
     End Sub
     Private Sub cboDBF18_textupdate(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboDBF18.TextUpdate
-        Dim lvFlagSuccess As Boolean
-        lvFlagSuccess = bpvDBFValidateDataField(cboDBF18.Tag)
+        bpvDBFValidateDataField(cboDBF18.Tag)
         bpvDBFCurrentRecordSaved = False
     End Sub
     Private Sub cboDBF19_textupdate(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboDBF19.TextUpdate
-        Dim lvFlagSuccess As Boolean
-        lvFlagSuccess = bpvDBFValidateDataField(cboDBF19.Tag)
+        bpvDBFValidateDataField(cboDBF19.Tag)
         bpvDBFCurrentRecordSaved = False
     End Sub
 
     Private Sub cboDBF20_textupdate(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboDBF20.TextUpdate
-        Dim lvFlagSuccess As Boolean
-        lvFlagSuccess = bpvDBFValidateDataField(cboDBF20.Tag)
+        bpvDBFValidateDataField(cboDBF20.Tag)
         bpvDBFCurrentRecordSaved = False
     End Sub
 
@@ -90,7 +83,7 @@ Partial Public Class DigitSpan
 
             ' Clear first so fields from the previous file cannot carry over into one that lacks
             ' them.
-            lvFlagSuccess = bpvDBFClearDemographics()
+            bpvDBFClearDemographics()
 
             Try
                 spvDBFCurrentUserFileName = spvSavedReportsPath & lvFileName

@@ -79,7 +79,7 @@ Partial Public Class DigitSpan
             'the program is being run and they forgot to make this directory.
         End If
         '--------------------------------------------------------------
-        sINI_CurrentINIFullFileName = (spvCurFullINIFileName) 'present name of ini file 11-15-2016
+        sINI_CurrentINIFullFileName = spvCurFullINIFileName 'present name of ini file 11-15-2016
         '**********************************************************************************
     End Sub
 
@@ -161,7 +161,7 @@ Partial Public Class DigitSpan
             '"VName=NewPatient"
             spvDBFVNames(iDBFItem) = spvGetXMLValue(spvDBFItems(iDBFItem), "VName")
             ' Records the text box name for a RESULTS field whatever its Type is.
-            If spvDBFVNames(iDBFItem) = "RESULTS" Then spvDBF_ResultsLoc = ("txtDBF" & iDBFItem.ToString("00"))
+            If spvDBFVNames(iDBFItem) = "RESULTS" Then spvDBF_ResultsLoc = "txtDBF" & iDBFItem.ToString("00")
             '**********************************************************************************
             spvDBFTypes(iDBFItem) = spvGetXMLValue(spvDBFItems(iDBFItem), "Type")
             '**********************************************************************************
@@ -195,7 +195,7 @@ Partial Public Class DigitSpan
                 '************************************************************************************
                 'there will be a lblNm that is associated with each of the DBF variables or data
                 '************************************************************************************
-                lblNm = ("lblDBF" & Format(iDBFItem, "00"))
+                lblNm = "lblDBF" & Format(iDBFItem, "00")
                 ' The label is created at run time and must be added before Controls(lblNm) can
                 ' find it below.
                 Dim LabelControlVar As New Label
@@ -226,7 +226,7 @@ Partial Public Class DigitSpan
                         pgC00DemographicsPage.Controls(ctrlname).BackColor = Color.Tan
                         pgC00DemographicsPage.Controls(ctrlname).ForeColor = Color.Black
                         ' The Tag holds the field number as two digits, for example "07".
-                        pgC00DemographicsPage.Controls(ctrlname).Tag = (Format(iDBFItem, "00"))
+                        pgC00DemographicsPage.Controls(ctrlname).Tag = Format(iDBFItem, "00")
                         pgC00DemographicsPage.Controls(ctrlname).Font = TheFont
                         ' Puts the control one pixel below its label and two pixels to the right
                         ' of the column edge.
@@ -235,8 +235,8 @@ Partial Public Class DigitSpan
                         ' WidHgt is read as fixed-width text: the first three characters are the
                         ' width and the next three the height, so "300060" gives 300 by 60. A
                         ' value shorter than six characters makes Substring throw.
-                        pgC00DemographicsPage.Controls(ctrlname).Width = Val((spvDBFWidthAndHeight(iDBFItem)).Substring(0, 3))
-                        pgC00DemographicsPage.Controls(ctrlname).Height = Val((spvDBFWidthAndHeight(iDBFItem)).Substring(3, 3))
+                        pgC00DemographicsPage.Controls(ctrlname).Width = Val(spvDBFWidthAndHeight(iDBFItem).Substring(0, 3))
+                        pgC00DemographicsPage.Controls(ctrlname).Height = Val(spvDBFWidthAndHeight(iDBFItem).Substring(3, 3))
                         '************************************************************************************
                         pgC00DemographicsPage.Controls(ctrlname).TabIndex = iDBFItem
                         '************************************************************************************
@@ -304,7 +304,7 @@ Partial Public Class DigitSpan
                             ' The dialog Tag names the text box that gets the chosen path. With
                             ' several FN fields, the last one takes both the Tag and the button
                             ' position.
-                            dlgC04BrowsForLocation.Tag = ("txtDBF" & iDBFItem.ToString("00"))
+                            dlgC04BrowsForLocation.Tag = "txtDBF" & iDBFItem.ToString("00")
                             btnC04BrowseForFiles.Top = pgC00DemographicsPage.Controls(ctrlname).Top
                             ' The browse button sits 10 pixels to the right of the text box, on
                             ' the same top line.
@@ -328,7 +328,7 @@ Partial Public Class DigitSpan
                         ' Width is Len times 11, so Len 10 gives 110. A missing Len gives
                         ' Val("Empty") = 0.
                         pgC00DemographicsPage.Controls(ctrlname).Width = Val(spvDBFLens(iDBFItem)) * 11
-                        pgC00DemographicsPage.Controls(ctrlname).Tag = (Format(iDBFItem, "00"))
+                        pgC00DemographicsPage.Controls(ctrlname).Tag = Format(iDBFItem, "00")
                         pgC00DemographicsPage.Controls(ctrlname).Font = TheFont
 
 

@@ -89,7 +89,7 @@ Partial Public Class DigitSpan
         Text = "D I G I - S P A N"
         ' Clearing runs while the context is NewRecordInCreation; the editing state is set only
         ' afterwards.
-        Dim bX As Boolean = bpvDBFClearDemographicsScreen()
+        bpvDBFClearDemographicsScreen()
         epvDBFCurrentContext = ipvDBFCurrentContext.ipvDBF_4_EditingOnScreen
         Text = "D I G I - S P A N"
         btnC04BrowseForFiles.Visible = True
@@ -302,7 +302,6 @@ Partial Public Class DigitSpan
         Dim spvDigitSpanTest As String                 'temporary variable for parsing
         Dim spvParse As StreamWriter
         Dim xFile As StreamWriter = Nothing
-        Dim ipdLOOP_CTR As Integer
         Dim ipdRepeatedLine As Integer
         Dim ipdCRLFPos As Integer
 
@@ -406,7 +405,6 @@ Partial Public Class DigitSpan
                         Case "CB"
                             spvDriberData &= pgC00DemographicsPage.Controls("cboDBF" & ipbX.ToString("00")).Text.PadRight(Val(spvDBFLens(ipbX))) & "|"
                         Case "RE"
-                            ipdLOOP_CTR = 1
                             ipdRepeatedLine = 0
                             spvDigitSpanTest = pgC00DemographicsPage.Controls("txtDBF" & ipbX.ToString("00")).Text
                             spvTestSeries = spvScoreTests(spvDigitSpanTest)

@@ -46,7 +46,6 @@ Partial Public Class DigitSpan
         '
         Dim ipLinePoint As Integer = 1
         '
-        Dim NLC As Integer = 0
         ReDim NRepeat(ipbNTests, 10)
         '
         Dim sPickedUp As String
@@ -83,9 +82,7 @@ Partial Public Class DigitSpan
         '
         Try
             '
-            Dim NTotalNumbersRepeated As Integer = 0
             Dim ipCurrentTestLengthIndex As Integer = 0
-            Dim ipFailureCount As Integer
             Dim ipSuccessCount As Integer
 
             '
@@ -99,9 +96,6 @@ Partial Public Class DigitSpan
                 '
                 ipLinePoint = InStr(sLines, vbCrLf) - 1
                 sPickedUp = Strings.Left(sLines, ipLinePoint)
-                If Strings.Left(sPickedUp, 1) = "1" Then
-                    sPickedUp = sPickedUp
-                End If
                 '
                 sLines = Mid(sLines, ipLinePoint + 3)
                 '
@@ -116,9 +110,6 @@ Partial Public Class DigitSpan
                 End If
                 '
                 ipCurrentTestLengthIndex = CInt(Strings.Left(sPickedUp, 2))
-                If ipCurrentTestLengthIndex > 3 Then
-                    ipCurrentTestLengthIndex = ipCurrentTestLengthIndex
-                End If
                 ' The first two characters are the level as two digits, e.g. "01". CInt throws on
                 ' anything else. The level must be 1 to ipbNTests; any other value is out of range
                 ' for the arrays and ends scoring with "Error".
@@ -210,7 +201,7 @@ N829:
         Dim bpFieldOK As Boolean = True
         ' The Tag holds the item number that indexes the spvDBF arrays. A Tag that does not start
         ' with digits gives item 0.
-        Dim ipItem As Integer = CInt(Val(sControlTag))
+        Dim ipItem As Integer = Val(sControlTag)
         '
         Select Case spvDBFTypes(ipItem)
             Case "TX"
@@ -218,7 +209,7 @@ N829:
                     MsgBox(sMSG_GetMessageText("TXLEM"), MsgBoxStyle.OkCancel, sMSG_GetMessageText("TXLNT") & ": >> " & spvDBFLabels(ipItem))
                     ' Truncating rewrites Text, which fires TextChanged and validates the field
                     ' again; the shortened text then passes.
-                    pgC00DemographicsPage.Controls(spvDBFControlName(ipItem)).Text = Strings.Left(pgC00DemographicsPage.Controls(spvDBFControlName(ipItem)).Text, CInt(Val(spvDBFLens(ipItem))))
+                    pgC00DemographicsPage.Controls(spvDBFControlName(ipItem)).Text = Strings.Left(pgC00DemographicsPage.Controls(spvDBFControlName(ipItem)).Text, Val(spvDBFLens(ipItem)))
                     bpFieldOK = False
                 End If
                 If spvDBFRequireds(ipItem) = "FN" Then
@@ -298,122 +289,102 @@ N829:
     End Function
     '
     Private Sub txtDBF01_TextChanged(sender As System.Object, e As System.EventArgs) Handles txtDBF01.TextChanged
-        Dim bpSaneFlag As Boolean
-        bpSaneFlag = bpvDBFValidateDataField(txtDBF01.Tag)
+        bpvDBFValidateDataField(txtDBF01.Tag)
         bpvDBFCurrentRecordSaved = False
     End Sub
 
     Private Sub txtDBF02_TextChanged(sender As System.Object, e As System.EventArgs) Handles txtDBF02.TextChanged
-        Dim bpSaneFlag As Boolean
-        bpSaneFlag = bpvDBFValidateDataField(txtDBF02.Tag)
+        bpvDBFValidateDataField(txtDBF02.Tag)
         bpvDBFCurrentRecordSaved = False
     End Sub
 
     Private Sub txtDBF03_TextChanged(sender As System.Object, e As System.EventArgs) Handles txtDBF03.TextChanged
-        Dim bpSaneFlag As Boolean
-        bpSaneFlag = bpvDBFValidateDataField(txtDBF03.Tag)
+        bpvDBFValidateDataField(txtDBF03.Tag)
         bpvDBFCurrentRecordSaved = False
     End Sub
 
     Private Sub txtDBF04_TextChanged(sender As System.Object, e As System.EventArgs) Handles txtDBF04.TextChanged
-        Dim bpSaneFlag As Boolean
-        bpSaneFlag = bpvDBFValidateDataField(txtDBF04.Tag)
+        bpvDBFValidateDataField(txtDBF04.Tag)
         bpvDBFCurrentRecordSaved = False
     End Sub
 
     Private Sub txtDBF05_TextChanged(sender As System.Object, e As System.EventArgs) Handles txtDBF05.TextChanged
-        Dim bpSaneFlag As Boolean
-        bpSaneFlag = bpvDBFValidateDataField(txtDBF05.Tag)
+        bpvDBFValidateDataField(txtDBF05.Tag)
         bpvDBFCurrentRecordSaved = False
     End Sub
 
     Private Sub txtDBF06TextChanged(sender As System.Object, e As System.EventArgs) Handles txtDBF06.TextChanged
-        Dim bpSaneFlag As Boolean
-        bpSaneFlag = bpvDBFValidateDataField(txtDBF06.Tag)
+        bpvDBFValidateDataField(txtDBF06.Tag)
         bpvDBFCurrentRecordSaved = False
     End Sub
 
     Private Sub txtDBF07_TextChanged(sender As System.Object, e As System.EventArgs) Handles txtDBF07.TextChanged
-        Dim bpSaneFlag As Boolean
-        bpSaneFlag = bpvDBFValidateDataField(txtDBF07.Tag)
+        bpvDBFValidateDataField(txtDBF07.Tag)
         bpvDBFCurrentRecordSaved = False
     End Sub
 
     Private Sub txtDBF08_TextChanged(sender As System.Object, e As System.EventArgs) Handles txtDBF08.TextChanged
-        Dim bpSaneFlag As Boolean
-        bpSaneFlag = bpvDBFValidateDataField(txtDBF08.Tag)
+        bpvDBFValidateDataField(txtDBF08.Tag)
         bpvDBFCurrentRecordSaved = False
     End Sub
 
     Private Sub txtDBF09_TextChanged(sender As System.Object, e As System.EventArgs) Handles txtDBF09.TextChanged
-        Dim bpSaneFlag As Boolean
-        bpSaneFlag = bpvDBFValidateDataField(txtDBF09.Tag)
+        bpvDBFValidateDataField(txtDBF09.Tag)
         bpvDBFCurrentRecordSaved = False
     End Sub
 
     Private Sub txtDBF10_TextChanged(sender As System.Object, e As System.EventArgs) Handles txtDBF10.TextChanged
-        Dim bpSaneFlag As Boolean
-        bpSaneFlag = bpvDBFValidateDataField(txtDBF10.Tag)
+        bpvDBFValidateDataField(txtDBF10.Tag)
         bpvDBFCurrentRecordSaved = False
     End Sub
 
     Private Sub txtDBF11_TextChanged(sender As System.Object, e As System.EventArgs) Handles txtDBF11.TextChanged
-        Dim bpSaneFlag As Boolean
-        bpSaneFlag = bpvDBFValidateDataField(txtDBF11.Tag)
+        bpvDBFValidateDataField(txtDBF11.Tag)
         bpvDBFCurrentRecordSaved = False
     End Sub
 
     Private Sub txtDBF12_TextChanged(sender As System.Object, e As System.EventArgs) Handles txtDBF12.TextChanged
-        Dim bpSaneFlag As Boolean
-        bpSaneFlag = bpvDBFValidateDataField(txtDBF12.Tag)
+        bpvDBFValidateDataField(txtDBF12.Tag)
         bpvDBFCurrentRecordSaved = False
     End Sub
 
     Private Sub txtDBF13_TextChanged(sender As System.Object, e As System.EventArgs) Handles txtDBF13.TextChanged
-        Dim bpSaneFlag As Boolean
-        bpSaneFlag = bpvDBFValidateDataField(txtDBF13.Tag)
+        bpvDBFValidateDataField(txtDBF13.Tag)
         bpvDBFCurrentRecordSaved = False
     End Sub
 
     Private Sub txtDBF14_TextChanged(sender As System.Object, e As System.EventArgs) Handles txtDBF14.TextChanged
-        Dim bpSaneFlag As Boolean
-        bpSaneFlag = bpvDBFValidateDataField(txtDBF14.Tag)
+        bpvDBFValidateDataField(txtDBF14.Tag)
         bpvDBFCurrentRecordSaved = False
     End Sub
 
     Private Sub txtDBF15_TextChanged(sender As System.Object, e As System.EventArgs) Handles txtDBF15.TextChanged
-        Dim bpSaneFlag As Boolean
-        bpSaneFlag = bpvDBFValidateDataField(txtDBF15.Tag)
+        bpvDBFValidateDataField(txtDBF15.Tag)
         bpvDBFCurrentRecordSaved = False
     End Sub
 
     Private Sub txtDBF16_TextChanged(sender As System.Object, e As System.EventArgs) Handles txtDBF16.TextChanged
-        Dim bpSaneFlag As Boolean
-        bpSaneFlag = bpvDBFValidateDataField(txtDBF16.Tag)
+        bpvDBFValidateDataField(txtDBF16.Tag)
         bpvDBFCurrentRecordSaved = False
     End Sub
 
     Private Sub txtDBF17_TextChanged(sender As System.Object, e As System.EventArgs) Handles txtDBF17.TextChanged
-        Dim bpSaneFlag As Boolean
-        bpSaneFlag = bpvDBFValidateDataField(txtDBF17.Tag)
+        bpvDBFValidateDataField(txtDBF17.Tag)
         bpvDBFCurrentRecordSaved = False
     End Sub
 
     Private Sub txtDBF18_TextChanged(sender As System.Object, e As System.EventArgs) Handles txtDBF18.TextChanged
-        Dim bpSaneFlag As Boolean
-        bpSaneFlag = bpvDBFValidateDataField(txtDBF18.Tag)
+        bpvDBFValidateDataField(txtDBF18.Tag)
         bpvDBFCurrentRecordSaved = False
     End Sub
 
     Private Sub txtDBF19_TextChanged(sender As System.Object, e As System.EventArgs) Handles txtDBF19.TextChanged
-        Dim bpSaneFlag As Boolean
-        bpSaneFlag = bpvDBFValidateDataField(txtDBF19.Tag)
+        bpvDBFValidateDataField(txtDBF19.Tag)
         bpvDBFCurrentRecordSaved = False
     End Sub
 
     Private Sub txtDBF20_TextChanged(sender As System.Object, e As System.EventArgs) Handles txtDBF20.TextChanged
-        Dim bpSaneFlag As Boolean
-        bpSaneFlag = bpvDBFValidateDataField(txtDBF20.Tag)
+        bpvDBFValidateDataField(txtDBF20.Tag)
         bpvDBFCurrentRecordSaved = False
     End Sub
 
@@ -447,12 +418,12 @@ N829:
         '  
         If bpvDBFCurrentRecordSaved = False Then
             ' Unsaved changes need confirmation; Cancel keeps the current record.
-            If MsgBox(sMSG_GetMessageText(("C01NS")), MsgBoxStyle.OkCancel, sMSG_GetMessageText(("C01NT"))) = MsgBoxResult.Cancel Then
+            If MsgBox(sMSG_GetMessageText("C01NS"), MsgBoxStyle.OkCancel, sMSG_GetMessageText("C01NT")) = MsgBoxResult.Cancel Then
                 Exit Sub
             End If
         End If
         '
-        dlgC02BrowsForFile.DefaultExt = sMSG_GetMessageText(("FNEXT"))
+        dlgC02BrowsForFile.DefaultExt = sMSG_GetMessageText("FNEXT")
         dlgC02BrowsForFile.InitialDirectory = spvClientDataPath
         If dlgC02BrowsForFile.ShowDialog = Windows.Forms.DialogResult.Cancel Then
             Exit Sub
@@ -462,7 +433,7 @@ N829:
         spvDBFCurrentExternalFileName = dlgC02BrowsForFile.FileName
         epvDBFCurrentContext = ipvDBFCurrentContext.ipvDBF_4_EditingOnScreen
         Me.Text = "D I G I - S P A N"
-        bpLoadOK = bpvDBFLoadData((spvDBFCurrentUserFileName))
+        bpLoadOK = bpvDBFLoadData(spvDBFCurrentUserFileName)
         If bpLoadOK = False Then
             ' A failed load drops back to the logged-in state and leaves buttons and field
             ' visibility unchanged.

@@ -1,8 +1,3 @@
-Imports System.IO.StreamReader
-Imports System.IO.StreamWriter
-Imports System.Threading
-
-
 Partial Public Class DigitSpan
     Inherits System.Windows.Forms.Form
 
@@ -262,7 +257,7 @@ Partial Public Class DigitSpan
         Dim sUserTag As String = sUserPassLine.Substring(1, sUserPassLine.IndexOf(":") - 1)
         Dim sUserName As String = Trim(sUserPassLine.Substring(sUserPassLine.IndexOf(":") + 1, sUserPassLine.IndexOf("]") - sUserPassLine.IndexOf(":") - 1))
         Dim sPassword As String = sUserPassLine.Substring(sUserPassLine.IndexOf("=") + 1)
-        Dim sResult, sEncrypted As String
+        Dim sEncrypted As String
         If (sPassword & Space(6)).Substring(0, 1) = "(" And (sPassword & Space(6)).Substring(5, 1) = ")" And IsNumeric((sPassword & Space(6)).Substring(1, 4)) Then
             If Len(Trim(sPassword)) > 0 And Not sPassword = "None" Then
                 sPassword = sENC_Decrypt(sPassword)
@@ -274,8 +269,7 @@ Partial Public Class DigitSpan
             End If
             Me.INI_PutINIValue("[" & sUserTag & ": " & sUserName & "]", sEncrypted)
         End If
-        sResult = "[" & sUserTag & ": " & sUserName & "]=" & sPassword
-        Return sResult
+        Return "[" & sUserTag & ": " & sUserName & "]=" & sPassword
     End Function
 
     Public Sub FatalError(ByRef strErr1 As String, ByRef strErr2 As String)
@@ -377,8 +371,8 @@ Partial Public Class DigitSpan
                     Exit Sub
                 End If
                 If Not bpvDBFCurrentRecordSaved Then
-                    lblDataAutoSaved.Top = CInt(Me.Top - (Me.Height - lblDataAutoSaved.Height / 2) / 2)
-                    lblDataAutoSaved.Left = CInt(Me.Left - (Me.Width - lblDataAutoSaved.Width / 2) / 2)
+                    lblDataAutoSaved.Top = Me.Top - (Me.Height - lblDataAutoSaved.Height / 2) / 2
+                    lblDataAutoSaved.Left = Me.Left - (Me.Width - lblDataAutoSaved.Width / 2) / 2
                     lblDataAutoSaved.Visible = True
                     If Not bpvDBFSaveData(True, True, False) Then
                         TabCtlDigitSpanTest.SelectedIndex = CInt(TabCtlDigitSpanTest.Tag)
@@ -389,19 +383,19 @@ Partial Public Class DigitSpan
                 End If
                 Beep()
                 If MsgBox(sMSG_GetMessageText("REDGM"), MsgBoxStyle.OkCancel, sMSG_GetMessageText("REDGT")) = MsgBoxResult.Cancel Then
-                    txtD01InstructionsPanel.Top = CInt(pgD00DigitSpanTest.Height / 10)
-                    txtD01InstructionsPanel.Width = CInt(pgD00DigitSpanTest.Width / 2)
-                    txtD01InstructionsPanel.Left = CInt(pgD00DigitSpanTest.Width / 2 - txtD01InstructionsPanel.Width / 2)
-                    txtD01InstructionsPanel.Height = CInt(pgD00DigitSpanTest.Height / 3)
+                    txtD01InstructionsPanel.Top = pgD00DigitSpanTest.Height / 10
+                    txtD01InstructionsPanel.Width = pgD00DigitSpanTest.Width / 2
+                    txtD01InstructionsPanel.Left = pgD00DigitSpanTest.Width / 2 - txtD01InstructionsPanel.Width / 2
+                    txtD01InstructionsPanel.Height = pgD00DigitSpanTest.Height / 3
                     txtD01InstructionsPanel.Text = ""
                     TabCtlDigitSpanTest.Tag = 2
                     TabCtlDigitSpanTest.SelectedIndex = CInt(TabCtlDigitSpanTest.Tag)
                     Exit Sub
                 End If
-                txtD01InstructionsPanel.Top = CInt(pgD00DigitSpanTest.Height / 10)
-                txtD01InstructionsPanel.Width = CInt(pgD00DigitSpanTest.Width / 2)
-                txtD01InstructionsPanel.Left = CInt(pgD00DigitSpanTest.Width / 2 - txtD01InstructionsPanel.Width / 2)
-                txtD01InstructionsPanel.Height = CInt(pgD00DigitSpanTest.Height / 3)
+                txtD01InstructionsPanel.Top = pgD00DigitSpanTest.Height / 10
+                txtD01InstructionsPanel.Width = pgD00DigitSpanTest.Width / 2
+                txtD01InstructionsPanel.Left = pgD00DigitSpanTest.Width / 2 - txtD01InstructionsPanel.Width / 2
+                txtD01InstructionsPanel.Height = pgD00DigitSpanTest.Height / 3
                 txtD01InstructionsPanel.Text = ""
                 TabCtlDigitSpanTest.Tag = 2
                 epvDBFCurrentContext = ipvDBFCurrentContext.ipvDBF_7_GivingTest
