@@ -730,8 +730,8 @@ Partial Public Class DigitSpan
         bpvDBFCurrentRecordSaved = False      'DISPLAY INDICATOR THAT CURRENT RECORD IS NOT YET SAVED TO STATIC MEMORY
     End Sub
 
-    Private Sub cboDBF05_textupdate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbodbf05.TextUpdate
-        bpvDBFValidateDataField(Me.cbodbf05.Tag)
+    Private Sub cboDBF05_textupdate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboDBF05.TextUpdate
+        bpvDBFValidateDataField(Me.cboDBF05.Tag)
         bpvDBFCurrentRecordSaved = False      'DISPLAY INDICATOR THAT CURRENT RECORD IS NOT YET SAVED TO STATIC MEMORY
     End Sub
 

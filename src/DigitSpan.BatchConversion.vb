@@ -22,8 +22,8 @@ Partial Public Class DigitSpan
         bpvDBFValidateDataField(cboDBF14.Tag)
         bpvDBFCurrentRecordSaved = False
     End Sub
-    Private Sub cboDBF15_textupdate(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbodbf15.TextUpdate
-        bpvDBFValidateDataField(cbodbf15.Tag)
+    Private Sub cboDBF15_textupdate(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboDBF15.TextUpdate
+        bpvDBFValidateDataField(cboDBF15.Tag)
         bpvDBFCurrentRecordSaved = False
     End Sub
     Private Sub cboDBF16_textupdate(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboDBF16.TextUpdate

@@ -27,7 +27,7 @@ Partial Class DigitSpan
         Me.btnC02LoadSavedRecord = New System.Windows.Forms.Button()
         Me.btnC01CreateNewRecord = New System.Windows.Forms.Button()
         Me.cboDBF06 = New System.Windows.Forms.ComboBox()
-        Me.cbodbf05 = New System.Windows.Forms.ComboBox()
+        Me.cboDBF05 = New System.Windows.Forms.ComboBox()
         Me.cboDBF07 = New System.Windows.Forms.ComboBox()
         Me.cboDBF09 = New System.Windows.Forms.ComboBox()
         Me.cboDBF12 = New System.Windows.Forms.ComboBox()
@@ -37,7 +37,7 @@ Partial Class DigitSpan
         Me.cboDBF11 = New System.Windows.Forms.ComboBox()
         Me.cboDBF13 = New System.Windows.Forms.ComboBox()
         Me.cboDBF14 = New System.Windows.Forms.ComboBox()
-        Me.cbodbf15 = New System.Windows.Forms.ComboBox()
+        Me.cboDBF15 = New System.Windows.Forms.ComboBox()
         Me.cboDBF03 = New System.Windows.Forms.ComboBox()
         Me.cboDBF16 = New System.Windows.Forms.ComboBox()
         Me.cboDBF17 = New System.Windows.Forms.ComboBox()
@@ -89,8 +89,8 @@ Partial Class DigitSpan
         Me.pgE00Reports = New System.Windows.Forms.TabPage()
         Me.btnE50ConvertDSTToDAT = New System.Windows.Forms.Button()
         Me.txtE01CurrentOptionsList = New System.Windows.Forms.TextBox()
-        Me.dlgC04BrowsForLocation = New System.Windows.Forms.SaveFileDialog()
-        Me.dlgC02BrowsForFile = New System.Windows.Forms.OpenFileDialog()
+        Me.dlgC04BrowseForLocation = New System.Windows.Forms.SaveFileDialog()
+        Me.dlgC02BrowseForFile = New System.Windows.Forms.OpenFileDialog()
         Me.timD19TimerControl = New System.Windows.Forms.Timer(Me.components)
         Me.TabCtlDigitSpanTest.SuspendLayout()
         Me.pgA00ExitDigitSpanPage.SuspendLayout()
@@ -264,7 +264,7 @@ Partial Class DigitSpan
         Me.pgC00DemographicsPage.Controls.Add(Me.btnC02LoadSavedRecord)
         Me.pgC00DemographicsPage.Controls.Add(Me.btnC01CreateNewRecord)
         Me.pgC00DemographicsPage.Controls.Add(Me.cboDBF06)
-        Me.pgC00DemographicsPage.Controls.Add(Me.cbodbf05)
+        Me.pgC00DemographicsPage.Controls.Add(Me.cboDBF05)
         Me.pgC00DemographicsPage.Controls.Add(Me.cboDBF07)
         Me.pgC00DemographicsPage.Controls.Add(Me.cboDBF09)
         Me.pgC00DemographicsPage.Controls.Add(Me.cboDBF12)
@@ -274,7 +274,7 @@ Partial Class DigitSpan
         Me.pgC00DemographicsPage.Controls.Add(Me.cboDBF11)
         Me.pgC00DemographicsPage.Controls.Add(Me.cboDBF13)
         Me.pgC00DemographicsPage.Controls.Add(Me.cboDBF14)
-        Me.pgC00DemographicsPage.Controls.Add(Me.cbodbf15)
+        Me.pgC00DemographicsPage.Controls.Add(Me.cboDBF15)
         Me.pgC00DemographicsPage.Controls.Add(Me.cboDBF03)
         Me.pgC00DemographicsPage.Controls.Add(Me.cboDBF16)
         Me.pgC00DemographicsPage.Controls.Add(Me.cboDBF17)
@@ -380,13 +380,13 @@ Partial Class DigitSpan
         Me.cboDBF06.Size = New System.Drawing.Size(106, 24)
         Me.cboDBF06.TabIndex = 39
         '
-        'cbodbf05
+        'cboDBF05
         '
-        Me.cbodbf05.FormattingEnabled = True
-        Me.cbodbf05.Location = New System.Drawing.Point(150, 121)
-        Me.cbodbf05.Name = "cbodbf05"
-        Me.cbodbf05.Size = New System.Drawing.Size(106, 24)
-        Me.cbodbf05.TabIndex = 38
+        Me.cboDBF05.FormattingEnabled = True
+        Me.cboDBF05.Location = New System.Drawing.Point(150, 121)
+        Me.cboDBF05.Name = "cboDBF05"
+        Me.cboDBF05.Size = New System.Drawing.Size(106, 24)
+        Me.cboDBF05.TabIndex = 38
         '
         'cboDBF07
         '
@@ -460,13 +460,13 @@ Partial Class DigitSpan
         Me.cboDBF14.Size = New System.Drawing.Size(106, 24)
         Me.cboDBF14.TabIndex = 29
         '
-        'cbodbf15
+        'cboDBF15
         '
-        Me.cbodbf15.FormattingEnabled = True
-        Me.cbodbf15.Location = New System.Drawing.Point(262, 137)
-        Me.cbodbf15.Name = "cbodbf15"
-        Me.cbodbf15.Size = New System.Drawing.Size(106, 24)
-        Me.cbodbf15.TabIndex = 28
+        Me.cboDBF15.FormattingEnabled = True
+        Me.cboDBF15.Location = New System.Drawing.Point(262, 137)
+        Me.cboDBF15.Name = "cboDBF15"
+        Me.cboDBF15.Size = New System.Drawing.Size(106, 24)
+        Me.cboDBF15.TabIndex = 28
         '
         'cboDBF03
         '
@@ -964,17 +964,17 @@ Partial Class DigitSpan
         Me.txtE01CurrentOptionsList.TabIndex = 0
         Me.txtE01CurrentOptionsList.Text = "Current Options"
         '
-        'dlgC04BrowsForLocation
+        'dlgC04BrowseForLocation
         '
-        Me.dlgC04BrowsForLocation.CheckFileExists = False
-        Me.dlgC04BrowsForLocation.DefaultExt = "DST"
-        Me.dlgC04BrowsForLocation.Title = "[C04DG]"
+        Me.dlgC04BrowseForLocation.CheckFileExists = False
+        Me.dlgC04BrowseForLocation.DefaultExt = "DST"
+        Me.dlgC04BrowseForLocation.Title = "[C04DG]"
         '
-        'dlgC02BrowsForFile
+        'dlgC02BrowseForFile
         '
-        Me.dlgC02BrowsForFile.DefaultExt = "DST"
-        Me.dlgC02BrowsForFile.FileName = "OpenFileDialog1"
-        Me.dlgC02BrowsForFile.Title = "[C02] Browse For File To Load"
+        Me.dlgC02BrowseForFile.DefaultExt = "DST"
+        Me.dlgC02BrowseForFile.FileName = "OpenFileDialog1"
+        Me.dlgC02BrowseForFile.Title = "[C02] Browse For File To Load"
         '
         'DigitSpan
         '

@@ -189,7 +189,7 @@ Partial Public Class DigitSpan
 
 
             ' A new font is made for each field and shared by its label and its control.
-            TheFont = New Font("Microsoft San Serif", 12)
+            TheFont = New Font("Microsoft Sans Serif", 12)
 
             If spvDBFTypes(iDBFItem) <> "HD" Then
                 '************************************************************************************
@@ -304,7 +304,7 @@ Partial Public Class DigitSpan
                             ' The dialog Tag names the text box that gets the chosen path. With
                             ' several FN fields, the last one takes both the Tag and the button
                             ' position.
-                            dlgC04BrowsForLocation.Tag = "txtDBF" & iDBFItem.ToString("00")
+                            dlgC04BrowseForLocation.Tag = "txtDBF" & iDBFItem.ToString("00")
                             btnC04BrowseForFiles.Top = pgC00DemographicsPage.Controls(ctrlname).Top
                             ' The browse button sits 10 pixels to the right of the text box, on
                             ' the same top line.
@@ -363,10 +363,10 @@ Partial Public Class DigitSpan
                                     cboDBF04.AutoCompleteSource = AutoCompleteSource.ListItems
                                     cboDBF04.AutoCompleteMode = AutoCompleteMode.Suggest
                                     cboDBF04.DropDownStyle = ComboBoxStyle.DropDownList
-                                Case 5 : cbodbf05.Items.Add(Strings.Left(tempprevious, InStr(tempprevious, G_RTB_CtrlNm) - 1))
-                                    cbodbf05.AutoCompleteSource = AutoCompleteSource.ListItems
-                                    cbodbf05.AutoCompleteMode = AutoCompleteMode.Suggest
-                                    cbodbf05.DropDownStyle = ComboBoxStyle.DropDownList
+                                Case 5 : cboDBF05.Items.Add(Strings.Left(tempprevious, InStr(tempprevious, G_RTB_CtrlNm) - 1))
+                                    cboDBF05.AutoCompleteSource = AutoCompleteSource.ListItems
+                                    cboDBF05.AutoCompleteMode = AutoCompleteMode.Suggest
+                                    cboDBF05.DropDownStyle = ComboBoxStyle.DropDownList
                                 Case 6 : cboDBF06.Items.Add(Strings.Left(tempprevious, InStr(tempprevious, G_RTB_CtrlNm) - 1))
                                     cboDBF06.AutoCompleteSource = AutoCompleteSource.ListItems
                                     cboDBF06.AutoCompleteMode = AutoCompleteMode.Suggest
@@ -403,10 +403,10 @@ Partial Public Class DigitSpan
                                     cboDBF14.AutoCompleteSource = AutoCompleteSource.ListItems
                                     cboDBF14.AutoCompleteMode = AutoCompleteMode.Suggest
                                     cboDBF14.DropDownStyle = ComboBoxStyle.DropDownList
-                                Case 15 : cbodbf15.Items.Add(Strings.Left(tempprevious, InStr(tempprevious, G_RTB_CtrlNm) - 1))
-                                    cbodbf15.AutoCompleteSource = AutoCompleteSource.ListItems
-                                    cbodbf15.AutoCompleteMode = AutoCompleteMode.Suggest
-                                    cbodbf15.DropDownStyle = ComboBoxStyle.DropDownList
+                                Case 15 : cboDBF15.Items.Add(Strings.Left(tempprevious, InStr(tempprevious, G_RTB_CtrlNm) - 1))
+                                    cboDBF15.AutoCompleteSource = AutoCompleteSource.ListItems
+                                    cboDBF15.AutoCompleteMode = AutoCompleteMode.Suggest
+                                    cboDBF15.DropDownStyle = ComboBoxStyle.DropDownList
                                 Case 16 : cboDBF16.Items.Add(Strings.Left(tempprevious, InStr(tempprevious, G_RTB_CtrlNm) - 1))
                                     cboDBF16.AutoCompleteSource = AutoCompleteSource.ListItems
                                     cboDBF16.AutoCompleteMode = AutoCompleteMode.Suggest

@@ -118,7 +118,7 @@ Partial Public Class DigitSpan
         btnC01CreateNewRecord.Text = sMSG_GetMessageText("C01TX")
         btnC02LoadSavedRecord.Text = sMSG_GetMessageText("C02TX")
         btnC03SaveCurrentRecord.Text = sMSG_GetMessageText("C03TX")
-        dlgC04BrowsForLocation.Title = sMSG_GetMessageText("C04TX")
+        dlgC04BrowseForLocation.Title = sMSG_GetMessageText("C04TX")
         btnC04BrowseForFiles.Text = sMSG_GetMessageText("C04TX")
         btnC05CancelRecord.Text = sMSG_GetMessageText("C05TX")
 

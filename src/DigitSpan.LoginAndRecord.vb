@@ -118,7 +118,7 @@ Partial Public Class DigitSpan
         btnC03SaveCurrentRecord.Visible = True
         btnC04BrowseForFiles.Visible = True
         btnC05CancelRecord.Visible = True
-        If bpvDBFSurpressFileNameUpdates Then Exit Sub
+        If bpvDBFSuppressFileNameUpdates Then Exit Sub
         For ipbX As Integer = 1 To ipvNumberOfDBFItems
             If spvDBFRequireds(ipbX) = "FN" Then
                 ' Every field whose required code is "FN" is appended in item order with no
@@ -162,7 +162,7 @@ Partial Public Class DigitSpan
         ' import, and the next record builds its file name from its own fields again.
         spvDBFCurrentUserFileName = ""
         spvDBFCurrentExternalFileName = ""
-        bpvDBFSurpressFileNameUpdates = False
+        bpvDBFSuppressFileNameUpdates = False
     End Function
 
     Private Function bpvDBFClearDemographics() As Boolean

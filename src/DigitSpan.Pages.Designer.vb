@@ -16,7 +16,7 @@ Partial Class DigitSpan
     Friend WithEvents lblB01UserName As System.Windows.Forms.Label
     Friend WithEvents txtB01Username As System.Windows.Forms.TextBox
     Friend WithEvents cboDBF06 As System.Windows.Forms.ComboBox
-    Friend WithEvents cbodbf05 As System.Windows.Forms.ComboBox
+    Friend WithEvents cboDBF05 As System.Windows.Forms.ComboBox
     Friend WithEvents cboDBF07 As System.Windows.Forms.ComboBox
     Friend WithEvents cboDBF09 As System.Windows.Forms.ComboBox
     Friend WithEvents cboDBF12 As System.Windows.Forms.ComboBox
@@ -26,7 +26,7 @@ Partial Class DigitSpan
     Friend WithEvents cboDBF11 As System.Windows.Forms.ComboBox
     Friend WithEvents cboDBF13 As System.Windows.Forms.ComboBox
     Friend WithEvents cboDBF14 As System.Windows.Forms.ComboBox
-    Friend WithEvents cbodbf15 As System.Windows.Forms.ComboBox
+    Friend WithEvents cboDBF15 As System.Windows.Forms.ComboBox
     Friend WithEvents cboDBF03 As System.Windows.Forms.ComboBox
     Friend WithEvents cboDBF16 As System.Windows.Forms.ComboBox
     Friend WithEvents cboDBF17 As System.Windows.Forms.ComboBox
@@ -58,6 +58,6 @@ Partial Class DigitSpan
     Friend WithEvents btnC01CreateNewRecord As System.Windows.Forms.Button
     Friend WithEvents btnC02LoadSavedRecord As System.Windows.Forms.Button
     Friend WithEvents btnC03SaveCurrentRecord As System.Windows.Forms.Button
-    Friend WithEvents dlgC04BrowsForLocation As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents dlgC04BrowseForLocation As System.Windows.Forms.SaveFileDialog
     Friend WithEvents btnC04BrowseForFiles As System.Windows.Forms.Button
 End Class

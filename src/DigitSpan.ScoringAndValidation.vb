@@ -215,7 +215,7 @@ N829:
                 If spvDBFRequireds(ipItem) = "FN" Then
                     ' Marks the coming file-name change as coming from here. If UpdateFileName
                     ' writes an FN-type field, that field's validation sees this flag and does not
-                    ' set bpvDBFSurpressFileNameUpdates.
+                    ' set bpvDBFSuppressFileNameUpdates.
                     bpvDBFUpdatingFileName = True
                     UpdateFileName(ipItem)
                 End If
@@ -257,7 +257,7 @@ N829:
                 ' Reached with the flag False only for a change not made through UpdateFileName,
                 ' which stops further automatic file-name updates.
                 If Not bpvDBFUpdatingFileName Then
-                    bpvDBFSurpressFileNameUpdates = True
+                    bpvDBFSuppressFileNameUpdates = True
                 End If
                 bpFieldOK = True
             Case "CB"
@@ -313,7 +313,7 @@ N829:
         bpvDBFCurrentRecordSaved = False
     End Sub
 
-    Private Sub txtDBF06TextChanged(sender As System.Object, e As System.EventArgs) Handles txtDBF06.TextChanged
+    Private Sub txtDBF06_TextChanged(sender As System.Object, e As System.EventArgs) Handles txtDBF06.TextChanged
         bpvDBFValidateDataField(txtDBF06.Tag)
         bpvDBFCurrentRecordSaved = False
     End Sub
@@ -423,14 +423,14 @@ N829:
             End If
         End If
         '
-        dlgC02BrowsForFile.DefaultExt = sMSG_GetMessageText("FNEXT")
-        dlgC02BrowsForFile.InitialDirectory = spvClientDataPath
-        If dlgC02BrowsForFile.ShowDialog = Windows.Forms.DialogResult.Cancel Then
+        dlgC02BrowseForFile.DefaultExt = sMSG_GetMessageText("FNEXT")
+        dlgC02BrowseForFile.InitialDirectory = spvClientDataPath
+        If dlgC02BrowseForFile.ShowDialog = Windows.Forms.DialogResult.Cancel Then
             Exit Sub
         End If
         '
-        spvDBFCurrentUserFileName = dlgC02BrowsForFile.FileName
-        spvDBFCurrentExternalFileName = dlgC02BrowsForFile.FileName
+        spvDBFCurrentUserFileName = dlgC02BrowseForFile.FileName
+        spvDBFCurrentExternalFileName = dlgC02BrowseForFile.FileName
         epvDBFCurrentContext = ipvDBFCurrentContext.ipvDBF_4_EditingOnScreen
         Me.Text = "D I G I - S P A N"
         bpLoadOK = bpvDBFLoadData(spvDBFCurrentUserFileName)
@@ -535,11 +535,11 @@ N829:
     '
     Private Sub btnC04BrowseForFiles_Click(sender As System.Object, e As System.EventArgs) Handles btnC04BrowseForFiles.Click
         '
-        If dlgC04BrowsForLocation.ShowDialog() <> DialogResult.OK Then Exit Sub
+        If dlgC04BrowseForLocation.ShowDialog() <> DialogResult.OK Then Exit Sub
         ' The dialog's Tag must hold the name of a control on the demographics page, which
         ' receives the chosen file name.
-        pgC00DemographicsPage.Controls.Item(dlgC04BrowsForLocation.Tag).text = dlgC04BrowsForLocation.FileName
-        spvDBFCurrentExternalFileName = dlgC04BrowsForLocation.FileName
+        pgC00DemographicsPage.Controls.Item(dlgC04BrowseForLocation.Tag).text = dlgC04BrowseForLocation.FileName
+        spvDBFCurrentExternalFileName = dlgC04BrowseForLocation.FileName
         '
     End Sub
     '

@@ -29,7 +29,7 @@ Partial Public Class DigitSpan
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents dlgC02BrowsForFile As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents dlgC02BrowseForFile As System.Windows.Forms.OpenFileDialog
     Friend WithEvents gbD05Keyboard As System.Windows.Forms.GroupBox
     Friend WithEvents txtD01InstructionsPanel As System.Windows.Forms.TextBox
     Friend WithEvents btnD05_Help As System.Windows.Forms.Button
@@ -133,7 +133,7 @@ Partial Public Class DigitSpan
     ' File control items:
 
     Dim bpvDBFCurrentRecordSaved As Boolean = True
-    Dim bpvDBFSurpressFileNameUpdates As Boolean = False
+    Dim bpvDBFSuppressFileNameUpdates As Boolean = False
     Dim bpvDBFUpdatingFileName As Boolean = False
     Dim spvDBFCurrentUserFileName As String = ""
     Dim spvDBFCurrentExternalFileName As String = ""

@@ -137,7 +137,7 @@ Friend NotInheritable Class Driver
         Type("txtDBF01", subject)
         Type("txtDBF02", "1")
         Type("txtDBF04", age)
-        Ctl(Of ComboBox)("cbodbf05").Text = "Female"
+        Ctl(Of ComboBox)("cboDBF05").Text = "Female"
         Click("btnC03SaveCurrentRecord")
         Return Path.Combine(Folder, "Data", "DS_" & subject & "1.DST")
     End Function

@@ -52,7 +52,7 @@ Public Class RecordTests
                        Assert.False(d.Ctl(Of TextBox)("txtDBF01").Visible)
                        d.FileToPick = record
                        d.Click("btnC02LoadSavedRecord")
-                       Assert.Equal({"S001", "42", "Female"}, {d.Ctl(Of TextBox)("txtDBF01").Text, d.Ctl(Of TextBox)("txtDBF04").Text, d.Ctl(Of ComboBox)("cbodbf05").Text})
+                       Assert.Equal({"S001", "42", "Female"}, {d.Ctl(Of TextBox)("txtDBF01").Text, d.Ctl(Of TextBox)("txtDBF04").Text, d.Ctl(Of ComboBox)("cboDBF05").Text})
                        Assert.True(d.Ctl(Of TextBox)("txtDBF01").Visible)
                        Assert.Empty(d.Boxes)
 
@@ -75,7 +75,7 @@ Public Class RecordTests
                        d.SaveRecord("S001", "42")
                        d.Click("btnC01CreateNewRecord")
                        Assert.True(d.Ctl(Of TextBox)("txtDBF01").Visible)
-                       Assert.Equal("0=Choose", d.Ctl(Of ComboBox)("cbodbf05").Text)
+                       Assert.Equal("0=Choose", d.Ctl(Of ComboBox)("cboDBF05").Text)
                        Assert.Equal(Date.Today.ToString("yyyy-MM-dd"), d.Ctl(Of TextBox)("txtDBF03").Text)
                        d.Type("txtDBF01", "S002")
                        d.Type("txtDBF02", "1")
@@ -86,7 +86,7 @@ Public Class RecordTests
                        Assert.Equal("Required field: >> Sex|The field SEX must be filled in.", d.Boxes.Last())
                        Dim record = Path.Combine(d.Folder, "Data", "DS_S0021.DST")
                        Assert.False(File.Exists(record))
-                       d.Ctl(Of ComboBox)("cbodbf05").Text = "Male"
+                       d.Ctl(Of ComboBox)("cboDBF05").Text = "Male"
                        d.Click("btnC03SaveCurrentRecord")
                        Assert.Contains(" <SEX> Male </SEX>", File.ReadAllLines(record))
                        Assert.Equal(2, d.Boxes.Count)
@@ -147,7 +147,7 @@ Public Class RecordTests
                        d.Type("txtDBF01", "S002")
                        d.Type("txtDBF02", "2")
                        d.Type("txtDBF04", "50")
-                       d.Ctl(Of ComboBox)("cbodbf05").Text = "Male"
+                       d.Ctl(Of ComboBox)("cboDBF05").Text = "Male"
                        d.Click("btnC04BrowseForFiles")
                        Assert.Equal(".\Data\DS_S0022.DST", d.Ctl(Of TextBox)("txtDBF07").Text)
                        d.FileToPick = Path.Combine(d.Folder, "Data", "chosen.DST")
