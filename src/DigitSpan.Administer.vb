@@ -21,19 +21,19 @@ Partial Public Class DigitSpan
         Dim iIPV_Strings_Loop_Index_Length As Integer   'NUMBER OF INSTRUCTION LINES TO DISPLAY
         ' Only two setups are distinct here: iteration 1 uses the LS keys and shows instruction
         ' screens, and every later iteration uses the RS keys and can end early.
-        Dim iNumOfPasses As Integer = 2    'HOLDS THE NUMBER OF NONE/IMMEDIATE/DELAYED CONDITIONS RUN IN EACH PASS
+        Dim iNumOfConditions As Integer = 2    'HOLDS THE NUMBER OF NONE/IMMEDIATE/DELAYED CONDITIONS RUN IN EACH PASS
 
-        Dim bMisspelled As Boolean          'FLAG TO KEEP TRACK OF WHETHER WORD WAS CORRECT OR MISSPELLED.   TRUE MEANS Correct.  FALSE MEANS misspelled.
+        Dim bCorrect As Boolean          'FLAG TO KEEP TRACK OF WHETHER WORD WAS CORRECT OR MISSPELLED.   TRUE MEANS Correct.  FALSE MEANS misspelled.
 
-        Dim iWordsToTestAtThisLevel As Integer          'COUNTS THE TRIALS AT THE CURRENT SPAN LENGTH
-        Dim iIntegerWordsAtThisLongItemSeen As Integer  'THE CURRENT SPAN LENGTH
+        Dim iTrial As Integer          'COUNTS THE TRIALS AT THE CURRENT SPAN LENGTH
+        Dim iSpan As Integer  'THE CURRENT SPAN LENGTH
 
         Dim iIntertrialTime As Integer = 1   'TIME-ISI BETWEEN WORDS IN MILLISECONDS
         Dim iRecitationTime As Integer = 1   'TIME-ISI BETWEEN WORDS IN MILLISECONDS
         Dim iSAPISpeakerSpeed As Integer = 1        'SPEED FOR SPEAKING WORDS
 
-        Dim iLongestItemSeen As Integer         'LONGEST CORRECTLY SEEN SPAN (WORD OR NONWORD)
-        Dim iTrialCounter As Integer            'HOLDS THE MISSED TRIALS SO WE CAN DROP OUT OF EACH PASS EARLY IF NEEDED
+        Dim iLongestSpan As Integer         'LONGEST SPAN GIVEN IN THIS CONDITION
+        Dim iMissedTrials As Integer            'HOLDS THE MISSED TRIALS SO WE CAN DROP OUT OF EACH PASS EARLY IF NEEDED
 
         'THE INSTRUCTIONS ARE CURRENTLY SET TO END WITH A BUTTON CLICK. THESE INSTRUCTIONS SHOULD BE SPOKEN
         '   ALOUD!
@@ -42,27 +42,27 @@ Partial Public Class DigitSpan
         Dim iCharacter As Integer
 
         Dim iErrorLoopMessageMax As Integer     'NUMBER OF WAIT LOOPS BEFORE THE MESSAGE IS DISPLAYED
-        Dim iMinimumNumberOfTrialsBeforeTestEndsOnError As Integer = 2
+        Dim iTrialsPerSpan As Integer = 2
         Dim iInstructionsPanelDefaultFontHeight As Integer
-        Dim iLoopCounterForUsedToManageErrorsManualWaits As Integer
-        Dim iMsWaittimeForCreatingItemDeliveryName As Integer
-        Dim iFirstPortOfLoopToMaxDigitSpanAllowedMilliseconds As Integer
+        Dim iWaitLoopsSinceMessage As Integer
+        Dim iMsResponseWait As Integer
+        Dim iMsPauseLeft As Integer
 
         Dim sNextTextLookupString As String
         Dim sWordItemToRecite As String
-        Dim sWordItemCategory As String         'THE CORRECT RESPONSE
+        Dim sCorrectAnswer As String         'THE CORRECT RESPONSE
         Dim sWordItemAnswer As String
         Dim sResultString As String
-        Dim dtAfterControlStarted As DateTime
-        Dim dtBeforeControlStarted As DateTime
-        Dim dtsResponseTimeCaptureDuration As TimeSpan
+        Dim dtSaveStarted As DateTime
+        Dim dtSaveEnded As DateTime
+        Dim dtsSaveDuration As TimeSpan
 
         Dim objVoice                            'OBJECT TO HANDLE SAPI SPEAKER
 
         'GIVE THEM PROPER INITIAL VALUES
 
         iErrorLoopMessageMax = Val(sMSG_GetMessageText("IDLET"))
-        iTrialCounter = 0
+        iMissedTrials = 0
         objVoice = CreateObject("SAPI.SPVoice")
 
         'THE SIZE OF THE FONT IN THE INSTRUCTIONS PANEL IS KEY FORM ANY LINE-BY-LINE SETTING OF HEIGHT
@@ -103,59 +103,59 @@ Partial Public Class DigitSpan
         'THESE ARE THE NEW GENERALIZED INSTRUCTIONS CONTROLLING THE TEST
 
         spvResults(0, 0, 0) = "000"
-        Dim iLoopForNoneIMmediateOrDelayedExecutions As Integer
+        Dim iCondition As Integer
         For iPassInt = 1 To iNUMBER_OF_PASSES   'THIS REFERS TO FIXED CONDITIONs OF DigitS COUNTS
             ' Builds the key for the pass, so pass 1 gives "1H".
             ProcessScreenButtonPairs(Format(iPassInt, "0") & "H")
             txtD01InstructionsPanel.Visible = False
             btnD01StartTestV2.Visible = False
 
-            For iLoopForNoneIMmediateOrDelayedExecutions = 1 To iNumOfPasses 'NONE, IMM, DEL  TRIES
+            For iCondition = 1 To iNumOfConditions 'NONE, IMM, DEL  TRIES
                 'SETUP VARIABLES FOR NONE, IMMEDIATE RECALL AND DELAYED RECALL EXECUTIONS
 
-                If iLoopForNoneIMmediateOrDelayedExecutions = 1 Then  'NONE TASK
+                If iCondition = 1 Then  'NONE TASK
                     ' Only the first character of each setting is read, so spans and trials per
                     ' span range from 0 to 9. A value of 0 skips the loop entirely.
-                    iLongestItemSeen = Val(Strings.Left(sMSG_GetMessageText(Format(iPassInt, "0") & "LSNI"), 1))
-                    iMinimumNumberOfTrialsBeforeTestEndsOnError = Val(Strings.Left(sMSG_GetMessageText(Format(iPassInt, "0") & "LSNT"), 1))
+                    iLongestSpan = Val(Strings.Left(sMSG_GetMessageText(Format(iPassInt, "0") & "LSNI"), 1))
+                    iTrialsPerSpan = Val(Strings.Left(sMSG_GetMessageText(Format(iPassInt, "0") & "LSNT"), 1))
                 Else
-                    iLongestItemSeen = Val(Strings.Left(sMSG_GetMessageText(Format(iPassInt, "0") & "RSNI"), 1))
-                    iMinimumNumberOfTrialsBeforeTestEndsOnError = Val(Strings.Left(sMSG_GetMessageText(Format(iPassInt, "0") & "RSNT"), 1))
+                    iLongestSpan = Val(Strings.Left(sMSG_GetMessageText(Format(iPassInt, "0") & "RSNI"), 1))
+                    iTrialsPerSpan = Val(Strings.Left(sMSG_GetMessageText(Format(iPassInt, "0") & "RSNT"), 1))
                 End If
 
                 ' This runs at the start of every condition, so the pass-level miss tally keeps
                 ' only the current condition's misses.
                 spvResults(iPassInt, 0, 0) = "000"
-                iWordsToTestAtThisLevel = 2       'RESET THE RETRIED NUMBER
-                iIntegerWordsAtThisLongItemSeen = 0
-                While iIntegerWordsAtThisLongItemSeen < iLongestItemSeen    'FOR ALL LONGEST ITEM SEEN SPANS UP TO MAXIMUM INTEGER
-                    iIntegerWordsAtThisLongItemSeen += 1
+                iTrial = 2       'RESET THE RETRIED NUMBER
+                iSpan = 0
+                While iSpan < iLongestSpan    'FOR ALL LONGEST ITEM SEEN SPANS UP TO MAXIMUM INTEGER
+                    iSpan += 1
 
                     'RESET THE RETRY CONDITION AT STARTUP AND WITHIN EVERY BASELINE CHANGE
-                    spvResults(iPassInt, iIntegerWordsAtThisLongItemSeen, 0) = "000"
-                    iTrialCounter = 0
-                    iWordsToTestAtThisLevel = 0
+                    spvResults(iPassInt, iSpan, 0) = "000"
+                    iMissedTrials = 0
+                    iTrial = 0
                     ' The number of trials at each span comes from the LSNT or RSNT setting read
                     ' above.
-                    While iWordsToTestAtThisLevel < iMinimumNumberOfTrialsBeforeTestEndsOnError    'FOR ALL BASELINE TRIES AT THIS (INTEGER) LEVEL
-                        iWordsToTestAtThisLevel += 1
-                        spvResults(iPassInt, iIntegerWordsAtThisLongItemSeen, iWordsToTestAtThisLevel) = "000"
+                    While iTrial < iTrialsPerSpan    'FOR ALL BASELINE TRIES AT THIS (INTEGER) LEVEL
+                        iTrial += 1
+                        spvResults(iPassInt, iSpan, iTrial) = "000"
 
                         'SETUP VARIABLES NEEDED TO RUN THE THINGS
                         spbAnswerThisTrial = ""
-                        If iLoopForNoneIMmediateOrDelayedExecutions = 1 Then
+                        If iCondition = 1 Then
                             'THIS IS THE SUB-CATEGORY LOOKUP
-                            sNextTextLookupString = sMSG_GetMessageText(Format(iPassInt, "0") & "LS" & Format(iIntegerWordsAtThisLongItemSeen, "0") & "Q")
+                            sNextTextLookupString = sMSG_GetMessageText(Format(iPassInt, "0") & "LS" & Format(iSpan, "0") & "Q")
                         Else
                             'THIS IS THE NONWORD PRIMARY LOOKUP
-                            sNextTextLookupString = sMSG_GetMessageText(Format(iPassInt, "0") & "RS" & Format(iIntegerWordsAtThisLongItemSeen, "0") & Format(iWordsToTestAtThisLevel, "0"))
+                            sNextTextLookupString = sMSG_GetMessageText(Format(iPassInt, "0") & "RS" & Format(iSpan, "0") & Format(iTrial, "0"))
                         End If
 
                         ' Each item text must contain "|". Without it, InStr returns 0 and Left is
                         ' asked for -1 characters. "472|472" gives the digits to play, "472", and
                         ' the expected answer, "472".
                         sWordItemToRecite = Trim(Strings.Left(sNextTextLookupString, InStr(sNextTextLookupString, "|") - 1))
-                        sWordItemCategory = Trim(Mid(sNextTextLookupString, InStr(sNextTextLookupString, "|") + 1))
+                        sCorrectAnswer = Trim(Mid(sNextTextLookupString, InStr(sNextTextLookupString, "|") + 1))
                         'RUN THE INTERTRIAL INTERVAL
                         lblD20SingleDigit.Visible = False
                         Call Thread.Sleep(iIntertrialTime)
@@ -208,7 +208,7 @@ Partial Public Class DigitSpan
 
                         ' Adds up the keypad wait time in milliseconds for the result record. It
                         ' counts only the sleeps in the loop below, 100 ms per pass.
-                        iMsWaittimeForCreatingItemDeliveryName = 0     'SAFELY INITIALIZE THE ERROR LOOP COUNTER
+                        iMsResponseWait = 0     'SAFELY INITIALIZE THE ERROR LOOP COUNTER
 
                         'THIS IS THE FUNCTIONAL CONSTRUCT IN EACH TRIED LOOP THAT WAITS FOR A KEYBOARD RETURN
 
@@ -230,7 +230,7 @@ Partial Public Class DigitSpan
                         spbAnswerThisTrial = ""              'NEW ANSWER!
 
                         'STARTS IN A MODE WHERE THE NEXT BUTION CLICK MUST BE SEEN BEFORE THE LOOP IS EXITED.
-                        iLoopCounterForUsedToManageErrorsManualWaits = 0
+                        iWaitLoopsSinceMessage = 0
                         ' Both the keypad Next button and the start button clear this flag, so
                         ' either click ends the wait.
                         bpbWaitingForNextButtonClick = True
@@ -243,20 +243,20 @@ Partial Public Class DigitSpan
                             ' 100 milliseconds toward the recorded wait.
                             System.Threading.Thread.Sleep(100)
 
-                            iLoopCounterForUsedToManageErrorsManualWaits += 1
+                            iWaitLoopsSinceMessage += 1
 
-                            iMsWaittimeForCreatingItemDeliveryName += 100
+                            iMsResponseWait += 100
 
                             ' After iErrorLoopMessageMax passes without an answer the prompt
                             ' appears. The counter then resets, so the prompt repeats for as long
                             ' as the wait lasts.
-                            If iLoopCounterForUsedToManageErrorsManualWaits > iErrorLoopMessageMax Then
+                            If iWaitLoopsSinceMessage > iErrorLoopMessageMax Then
 
                                 ' The title ends with pass, span and trial, then the digits. Pass
                                 ' 1, span 3, trial 2 with "472" gives "01/03/02472".
-                                MsgBox(sMSG_GetMessageText("TOOLM"), MsgBoxStyle.Critical, sMSG_GetMessageText("TOOLT") & iPassInt.ToString("00/") & iIntegerWordsAtThisLongItemSeen.ToString("00/") & iWordsToTestAtThisLevel.ToString("00") & sWordItemToRecite)
+                                MsgBox(sMSG_GetMessageText("TOOLM"), MsgBoxStyle.Critical, sMSG_GetMessageText("TOOLT") & iPassInt.ToString("00/") & iSpan.ToString("00/") & iTrial.ToString("00") & sWordItemToRecite)
 
-                                iLoopCounterForUsedToManageErrorsManualWaits = 0
+                                iWaitLoopsSinceMessage = 0
                             End If
                         End While
 
@@ -274,72 +274,72 @@ Partial Public Class DigitSpan
                         ' Backspace on an empty display appends the backspace key to the answer.
                         ' Those keys are removed before an exact, character-for-character
                         ' comparison with the expected text.
-                        If sWordItemAnswer.Replace(spvKeyForBackSpaceKey, "") = sWordItemCategory Then
+                        If sWordItemAnswer.Replace(spvKeyForBackSpaceKey, "") = sCorrectAnswer Then
                             'DID THE COMPLETE ANSWER STRING MATCH THE CORRECT RESPONSE?
-                            bMisspelled = True       'Correct
+                            bCorrect = True       'Correct
                             ' Pass 1, span 3, trial 2, answer "472" and a wait of 3200 ms give
                             ' "010302_C_472      _472      _03200". The record keeps the raw
                             ' answer, backspace keys included. PadRight only pads and never cuts
                             ' longer answers.
-                            sResultString = Format(iPassInt, "00") & Format(iIntegerWordsAtThisLongItemSeen, "00") & Format(iWordsToTestAtThisLevel, "00") & "_C_" _
-                            & spbAnswerThisTrial.PadRight(9) & "_" & sWordItemCategory.PadRight(9) & "_" & iMsWaittimeForCreatingItemDeliveryName.ToString("00000")
+                            sResultString = Format(iPassInt, "00") & Format(iSpan, "00") & Format(iTrial, "00") & "_C_" _
+                            & spbAnswerThisTrial.PadRight(9) & "_" & sCorrectAnswer.PadRight(9) & "_" & iMsResponseWait.ToString("00000")
 
                             ' A correct answer resets the miss count. Together with the reset at
                             ' each new span, the early stop below needs every trial at one span to
                             ' be missed.
-                            iTrialCounter = 0
+                            iMissedTrials = 0
                         Else
-                            bMisspelled = False
-                            sResultString = Format(iPassInt, "00") & Format(iIntegerWordsAtThisLongItemSeen, "00") & Format(iWordsToTestAtThisLevel, "00") & "_X_" _
-                            & spbAnswerThisTrial.PadRight(9) & "_" & sWordItemCategory.PadRight(9) & "_" & iMsWaittimeForCreatingItemDeliveryName.ToString("00000")
+                            bCorrect = False
+                            sResultString = Format(iPassInt, "00") & Format(iSpan, "00") & Format(iTrial, "00") & "_X_" _
+                            & spbAnswerThisTrial.PadRight(9) & "_" & sCorrectAnswer.PadRight(9) & "_" & iMsResponseWait.ToString("00000")
 
                             'RECORD MISSED ITEM
-                            spvResults(iPassInt, iIntegerWordsAtThisLongItemSeen, 0) = Format(Val(spvResults(iPassInt, iIntegerWordsAtThisLongItemSeen, 0)) + 1, "000")
+                            spvResults(iPassInt, iSpan, 0) = Format(Val(spvResults(iPassInt, iSpan, 0)) + 1, "000")
                             spvResults(iPassInt, 0, 0) = Format(Val(spvResults(iPassInt, 0, 0)) + 1, "000")
                             spvResults(0, 0, 0) = Format(Val(spvResults(0, 0, 0)) + 1, "000")
 
-                            iTrialCounter += 1
+                            iMissedTrials += 1
                         End If
                         'RECORD THE VERBATIM CAPTURE AND SAVE STRING OF VALUES.
-                        spvResults(iPassInt, iIntegerWordsAtThisLongItemSeen, iWordsToTestAtThisLevel) = sResultString
+                        spvResults(iPassInt, iSpan, iTrial) = sResultString
                         ' spvDBF_ResultsLoc must name a control placed directly on the
                         ' demographics page. One line is added per trial.
                         Me.pgC00DemographicsPage.Controls(spvDBF_ResultsLoc).Text = Me.pgC00DemographicsPage.Controls(spvDBF_ResultsLoc).Text & sResultString & vbCrLf
 
                         'GET THE TIME TO SAVE THE DATA - THIS SHOULD BE FAST
-                        dtAfterControlStarted = Now
+                        dtSaveStarted = Now
                         ' The save is timed so that its duration can be taken out of the
                         ' intertrial pause below.
                         bpvDBFSaveData(False, False, True)
-                        dtBeforeControlStarted = Now
-                        dtsResponseTimeCaptureDuration = dtBeforeControlStarted.Subtract(dtAfterControlStarted)
+                        dtSaveEnded = Now
+                        dtsSaveDuration = dtSaveEnded.Subtract(dtSaveStarted)
 
                         lblD20SingleDigit.Visible = False   'sets the display of the object to false
                         ' The pause left after the save: with DINTR 1000 and a 150 ms save, the
                         ' code sleeps 850 ms. If the save took longer than DINTR, it does not
                         ' sleep.
-                        iFirstPortOfLoopToMaxDigitSpanAllowedMilliseconds = iIntertrialTime - dtsResponseTimeCaptureDuration.TotalMilliseconds
-                        If iFirstPortOfLoopToMaxDigitSpanAllowedMilliseconds > 0 Then
-                            Call Thread.Sleep(iFirstPortOfLoopToMaxDigitSpanAllowedMilliseconds)
+                        iMsPauseLeft = iIntertrialTime - dtsSaveDuration.TotalMilliseconds
+                        If iMsPauseLeft > 0 Then
+                            Call Thread.Sleep(iMsPauseLeft)
                         End If
                         '==============================================================================================
 
                         'INSTRUCTIONS SCREEN AFTER A CORRECT ANSWER
-                        If iLoopForNoneIMmediateOrDelayedExecutions = 1 And bMisspelled Then
+                        If iCondition = 1 And bCorrect Then
                             ' Only the first condition shows this screen. With pass 1 and span 3,
                             ' the first character of "1LC30" gives the line count (0 to 9). The
                             ' lines come from "1LC31" onward, the button text from "1LC3B" and the
                             ' recording name from "1LC3S".
-                            iIPV_Strings_Loop_Index_Length = Val(Strings.Left(sMSG_GetMessageText(Format(iPassInt, "0") & "LC" & Format(iIntegerWordsAtThisLongItemSeen, "0") & "0"), 1))            'GETS TOTAL NUMBER OF LINES TO DISPLAY
+                            iIPV_Strings_Loop_Index_Length = Val(Strings.Left(sMSG_GetMessageText(Format(iPassInt, "0") & "LC" & Format(iSpan, "0") & "0"), 1))            'GETS TOTAL NUMBER OF LINES TO DISPLAY
                             ' Four lines at a spaced height of 20 make the panel 80 pixels high.
                             txtD01InstructionsPanel.Height = (iIPV_Strings_Loop_Index_Length * iInstructionsPanelDefaultFontHeight)
                             txtD01InstructionsPanel.Text = ""
                             For iDBF_Strings_Loop_Index = 1 To iIPV_Strings_Loop_Index_Length
-                                txtD01InstructionsPanel.Text = txtD01InstructionsPanel.Text & sMSG_GetMessageText(Format(iPassInt, "0") & "LC" & Format(iIntegerWordsAtThisLongItemSeen, "0") & Format(iDBF_Strings_Loop_Index, "0")) & vbCrLf
+                                txtD01InstructionsPanel.Text = txtD01InstructionsPanel.Text & sMSG_GetMessageText(Format(iPassInt, "0") & "LC" & Format(iSpan, "0") & Format(iDBF_Strings_Loop_Index, "0")) & vbCrLf
 
                             Next iDBF_Strings_Loop_Index
 
-                            btnD01StartTestV2.Text = sMSG_GetMessageText(Format(iPassInt, "0") & "LC" & Format(iIntegerWordsAtThisLongItemSeen, "0") & "B")
+                            btnD01StartTestV2.Text = sMSG_GetMessageText(Format(iPassInt, "0") & "LC" & Format(iSpan, "0") & "B")
                             '==============================================================================================
                             'NOW MAKE THE BUTTON VISIABLE
 
@@ -360,7 +360,7 @@ Partial Public Class DigitSpan
                                 Try
                                     ' WaitToComplete blocks until the recording ends, and no input
                                     ' is handled during playback.
-                                    My.Computer.Audio.Play(spvWaveSoundsPath & sMSG_GetMessageText(Format(iPassInt, "0") & "LC" & Format(iIntegerWordsAtThisLongItemSeen, "0") & "S"), AudioPlayMode.WaitToComplete)     'LOUD
+                                    My.Computer.Audio.Play(spvWaveSoundsPath & sMSG_GetMessageText(Format(iPassInt, "0") & "LC" & Format(iSpan, "0") & "S"), AudioPlayMode.WaitToComplete)     'LOUD
                                 Catch
                                     Beep()
                                 End Try
@@ -382,18 +382,18 @@ Partial Public Class DigitSpan
                         End If
                         '==============================================================================================
                         'INSTRUCTIONS SCREEN AFTER AN INCORRECT ANSWER
-                        If iLoopForNoneIMmediateOrDelayedExecutions = 1 And Not bMisspelled Then
+                        If iCondition = 1 And Not bCorrect Then
                             ' Same layout as the correct-answer screen, read from the "LI" keys,
                             ' for example "1LI30" for the line count.
-                            iIPV_Strings_Loop_Index_Length = Val(Strings.Left(sMSG_GetMessageText(Format(iPassInt, "0") & "LI" & Format(iIntegerWordsAtThisLongItemSeen, "0") & "0"), 1))            'GETS TOTAL NUMBER OF LINES TO DISPLAY
+                            iIPV_Strings_Loop_Index_Length = Val(Strings.Left(sMSG_GetMessageText(Format(iPassInt, "0") & "LI" & Format(iSpan, "0") & "0"), 1))            'GETS TOTAL NUMBER OF LINES TO DISPLAY
                             txtD01InstructionsPanel.Height = (iIPV_Strings_Loop_Index_Length * iInstructionsPanelDefaultFontHeight)
                             txtD01InstructionsPanel.Text = ""
                             For iDBF_Strings_Loop_Index = 1 To iIPV_Strings_Loop_Index_Length
-                                txtD01InstructionsPanel.Text = txtD01InstructionsPanel.Text & sMSG_GetMessageText(Format(iPassInt, "0") & "LI" & Format(iIntegerWordsAtThisLongItemSeen, "0") & Format(iDBF_Strings_Loop_Index, "0")) & vbCrLf
+                                txtD01InstructionsPanel.Text = txtD01InstructionsPanel.Text & sMSG_GetMessageText(Format(iPassInt, "0") & "LI" & Format(iSpan, "0") & Format(iDBF_Strings_Loop_Index, "0")) & vbCrLf
 
                             Next iDBF_Strings_Loop_Index
 
-                            btnD01StartTestV2.Text = sMSG_GetMessageText(Format(iPassInt, "0") & "LI" & Format(iIntegerWordsAtThisLongItemSeen, "0") & "B")
+                            btnD01StartTestV2.Text = sMSG_GetMessageText(Format(iPassInt, "0") & "LI" & Format(iSpan, "0") & "B")
                             '==============================================================================================
                             'NOW MAKE THE BUTTON VISIABLE
 
@@ -406,7 +406,7 @@ Partial Public Class DigitSpan
 
                             If spvAlsoSpeakInstructions.ToUpper = "YES" Then
                                 Try
-                                    My.Computer.Audio.Play(spvWaveSoundsPath & sMSG_GetMessageText(Format(iPassInt, "0") & "LI" & Format(iIntegerWordsAtThisLongItemSeen, "0") & "S"), AudioPlayMode.WaitToComplete)     'LOUD
+                                    My.Computer.Audio.Play(spvWaveSoundsPath & sMSG_GetMessageText(Format(iPassInt, "0") & "LI" & Format(iSpan, "0") & "S"), AudioPlayMode.WaitToComplete)     'LOUD
                                 Catch
                                     Beep()
                                 End Try
@@ -427,18 +427,18 @@ Partial Public Class DigitSpan
                         '==============================================================================================
 
                         'INSTRUCTIONS SCREEN BEFORE MOVING ON TO THE NEXT SPAN LENGTH
-                        If iLoopForNoneIMmediateOrDelayedExecutions = 1 And iIntegerWordsAtThisLongItemSeen < iLongestItemSeen Then
+                        If iCondition = 1 And iSpan < iLongestSpan Then
                             ' Runs after every trial at a span below the longest, not once per
                             ' span. Its keys are "LA", for example "1LA30".
-                            iIPV_Strings_Loop_Index_Length = Val(Strings.Left(sMSG_GetMessageText(Format(iPassInt, "0") & "LA" & Format(iIntegerWordsAtThisLongItemSeen, "0") & "0"), 1))            'GETS TOTAL NUMBER OF LINES TO DISPLAY
+                            iIPV_Strings_Loop_Index_Length = Val(Strings.Left(sMSG_GetMessageText(Format(iPassInt, "0") & "LA" & Format(iSpan, "0") & "0"), 1))            'GETS TOTAL NUMBER OF LINES TO DISPLAY
                             txtD01InstructionsPanel.Height = (iIPV_Strings_Loop_Index_Length * iInstructionsPanelDefaultFontHeight)
                             txtD01InstructionsPanel.Text = ""
                             For iDBF_Strings_Loop_Index = 1 To iIPV_Strings_Loop_Index_Length
-                                txtD01InstructionsPanel.Text = txtD01InstructionsPanel.Text & sMSG_GetMessageText(Format(iPassInt, "0") & "LA" & Format(iIntegerWordsAtThisLongItemSeen, "0") & Format(iDBF_Strings_Loop_Index, "0")) & vbCrLf
+                                txtD01InstructionsPanel.Text = txtD01InstructionsPanel.Text & sMSG_GetMessageText(Format(iPassInt, "0") & "LA" & Format(iSpan, "0") & Format(iDBF_Strings_Loop_Index, "0")) & vbCrLf
 
                             Next iDBF_Strings_Loop_Index
 
-                            btnD01StartTestV2.Text = sMSG_GetMessageText(Format(iPassInt, "0") & "LA" & Format(iIntegerWordsAtThisLongItemSeen, "0") & "B")
+                            btnD01StartTestV2.Text = sMSG_GetMessageText(Format(iPassInt, "0") & "LA" & Format(iSpan, "0") & "B")
                             '==============================================================================================
                             'NOW MAKE THE BUTTON VISIABLE
 
@@ -451,7 +451,7 @@ Partial Public Class DigitSpan
 
                             If spvAlsoSpeakInstructions.ToUpper = "YES" Then
                                 Try
-                                    My.Computer.Audio.Play(spvWaveSoundsPath & sMSG_GetMessageText(Format(iPassInt, "0") & "LA" & Format(iIntegerWordsAtThisLongItemSeen, "0") & "S"), AudioPlayMode.WaitToComplete)     'LOUD
+                                    My.Computer.Audio.Play(spvWaveSoundsPath & sMSG_GetMessageText(Format(iPassInt, "0") & "LA" & Format(iSpan, "0") & "S"), AudioPlayMode.WaitToComplete)     'LOUD
                                 Catch
                                     Beep()
                                 End Try
@@ -474,12 +474,12 @@ Partial Public Class DigitSpan
                     '==============================================================================================
 
                     'END THIS CONDITION EARLY IF TOO MANY TRIALS WERE MISSED AT THIS SPAN
-                    If Not (iLoopForNoneIMmediateOrDelayedExecutions = 1) And iTrialCounter >= iMinimumNumberOfTrialsBeforeTestEndsOnError Then
-                        iIntegerWordsAtThisLongItemSeen = iLongestItemSeen + 1
+                    If Not (iCondition = 1) And iMissedTrials >= iTrialsPerSpan Then
+                        iSpan = iLongestSpan + 1
                     End If
                 End While
 
-            Next iLoopForNoneIMmediateOrDelayedExecutions
+            Next iCondition
             '=============================================================
         Next iPassInt
 

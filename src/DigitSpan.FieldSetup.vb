@@ -114,9 +114,9 @@ Partial Public Class DigitSpan
         xLocations(3) = pgC00DemographicsPage.Width / 4 * 2
         xLocations(4) = pgC00DemographicsPage.Width / 4 * 3
 
-        Dim tempprevious As String
+        Dim sChoicesLeft As String
         Dim ctrlname, lblNm As String
-        Dim G_RTB_CtrlNm As String 'delimiter of the list of valid items
+        Dim sChoiceSeparator As String 'delimiter of the list of valid items
         Dim TheFont As Font
 
         'this placement of the items is not automatic. E.g MyValue10x20:xxxxx means put this value in row 10 column 20, the appearance of
@@ -337,103 +337,103 @@ Partial Public Class DigitSpan
                         ' and the choices are Male and Female. A last choice with no closing
                         ' separator makes InStr return 0 and Left throw. A CB field with no Valid
                         ' entry gets "Empty" here, which has no closing separator.
-                        G_RTB_CtrlNm = Strings.Left(spvDBFValids(iDBFItem), 1)
-                        tempprevious = Mid(spvDBFValids(iDBFItem), 2)
+                        sChoiceSeparator = Strings.Left(spvDBFValids(iDBFItem), 1)
+                        sChoicesLeft = Mid(spvDBFValids(iDBFItem), 2)
                         'now you will add items to the combobox (with each field has its own unique list for cbo's). These are stored in the
                         'header file accessed above. iDBFItem marks which field will be addressed here 
-                        While Len(tempprevious) > 0
+                        While Len(sChoicesLeft) > 0
                             ' Controls() returns a plain Control, which has no Items or
                             ' DropDownStyle, so each combo box is reached by its own field. Only
                             ' fields 1 to 20 get their choices.
                             Select Case iDBFItem
-                                Case 1 : cboDBF01.Items.Add(Strings.Left(tempprevious, InStr(tempprevious, G_RTB_CtrlNm) - 1))
+                                Case 1 : cboDBF01.Items.Add(Strings.Left(sChoicesLeft, InStr(sChoicesLeft, sChoiceSeparator) - 1))
                                     cboDBF01.AutoCompleteSource = AutoCompleteSource.ListItems
                                     cboDBF01.AutoCompleteMode = AutoCompleteMode.Suggest
                                     ' DropDownList limits the entry to the listed choices.
                                     cboDBF01.DropDownStyle = ComboBoxStyle.DropDownList
-                                Case 2 : cboDBF02.Items.Add(Strings.Left(tempprevious, InStr(tempprevious, G_RTB_CtrlNm) - 1))
+                                Case 2 : cboDBF02.Items.Add(Strings.Left(sChoicesLeft, InStr(sChoicesLeft, sChoiceSeparator) - 1))
                                     cboDBF02.AutoCompleteSource = AutoCompleteSource.ListItems
                                     cboDBF02.AutoCompleteMode = AutoCompleteMode.Suggest
                                     cboDBF02.DropDownStyle = ComboBoxStyle.DropDownList
-                                Case 3 : cboDBF03.Items.Add(Strings.Left(tempprevious, InStr(tempprevious, G_RTB_CtrlNm) - 1))
+                                Case 3 : cboDBF03.Items.Add(Strings.Left(sChoicesLeft, InStr(sChoicesLeft, sChoiceSeparator) - 1))
                                     cboDBF03.AutoCompleteSource = AutoCompleteSource.ListItems
                                     cboDBF03.AutoCompleteMode = AutoCompleteMode.Suggest
                                     cboDBF03.DropDownStyle = ComboBoxStyle.DropDownList
-                                Case 4 : cboDBF04.Items.Add(Strings.Left(tempprevious, InStr(tempprevious, G_RTB_CtrlNm) - 1))
+                                Case 4 : cboDBF04.Items.Add(Strings.Left(sChoicesLeft, InStr(sChoicesLeft, sChoiceSeparator) - 1))
                                     cboDBF04.AutoCompleteSource = AutoCompleteSource.ListItems
                                     cboDBF04.AutoCompleteMode = AutoCompleteMode.Suggest
                                     cboDBF04.DropDownStyle = ComboBoxStyle.DropDownList
-                                Case 5 : cboDBF05.Items.Add(Strings.Left(tempprevious, InStr(tempprevious, G_RTB_CtrlNm) - 1))
+                                Case 5 : cboDBF05.Items.Add(Strings.Left(sChoicesLeft, InStr(sChoicesLeft, sChoiceSeparator) - 1))
                                     cboDBF05.AutoCompleteSource = AutoCompleteSource.ListItems
                                     cboDBF05.AutoCompleteMode = AutoCompleteMode.Suggest
                                     cboDBF05.DropDownStyle = ComboBoxStyle.DropDownList
-                                Case 6 : cboDBF06.Items.Add(Strings.Left(tempprevious, InStr(tempprevious, G_RTB_CtrlNm) - 1))
+                                Case 6 : cboDBF06.Items.Add(Strings.Left(sChoicesLeft, InStr(sChoicesLeft, sChoiceSeparator) - 1))
                                     cboDBF06.AutoCompleteSource = AutoCompleteSource.ListItems
                                     cboDBF06.AutoCompleteMode = AutoCompleteMode.Suggest
                                     cboDBF06.DropDownStyle = ComboBoxStyle.DropDownList
-                                Case 7 : cboDBF07.Items.Add(Strings.Left(tempprevious, InStr(tempprevious, G_RTB_CtrlNm) - 1))
+                                Case 7 : cboDBF07.Items.Add(Strings.Left(sChoicesLeft, InStr(sChoicesLeft, sChoiceSeparator) - 1))
                                     cboDBF07.AutoCompleteSource = AutoCompleteSource.ListItems
                                     cboDBF07.AutoCompleteMode = AutoCompleteMode.Suggest
                                     cboDBF07.DropDownStyle = ComboBoxStyle.DropDownList
-                                Case 8 : cboDBF08.Items.Add(Strings.Left(tempprevious, InStr(tempprevious, G_RTB_CtrlNm) - 1))
+                                Case 8 : cboDBF08.Items.Add(Strings.Left(sChoicesLeft, InStr(sChoicesLeft, sChoiceSeparator) - 1))
                                     cboDBF08.AutoCompleteSource = AutoCompleteSource.ListItems
                                     cboDBF08.AutoCompleteMode = AutoCompleteMode.Suggest
                                     cboDBF08.DropDownStyle = ComboBoxStyle.DropDownList
-                                Case 9 : cboDBF09.Items.Add(Strings.Left(tempprevious, InStr(tempprevious, G_RTB_CtrlNm) - 1))
+                                Case 9 : cboDBF09.Items.Add(Strings.Left(sChoicesLeft, InStr(sChoicesLeft, sChoiceSeparator) - 1))
                                     cboDBF09.AutoCompleteSource = AutoCompleteSource.ListItems
                                     cboDBF09.AutoCompleteMode = AutoCompleteMode.Suggest
                                     cboDBF09.DropDownStyle = ComboBoxStyle.DropDownList
-                                Case 10 : cboDBF10.Items.Add(Strings.Left(tempprevious, InStr(tempprevious, G_RTB_CtrlNm) - 1))
+                                Case 10 : cboDBF10.Items.Add(Strings.Left(sChoicesLeft, InStr(sChoicesLeft, sChoiceSeparator) - 1))
                                     cboDBF10.AutoCompleteSource = AutoCompleteSource.ListItems
                                     cboDBF10.AutoCompleteMode = AutoCompleteMode.Suggest
                                     cboDBF10.DropDownStyle = ComboBoxStyle.DropDownList
-                                Case 11 : cboDBF11.Items.Add(Strings.Left(tempprevious, InStr(tempprevious, G_RTB_CtrlNm) - 1))
+                                Case 11 : cboDBF11.Items.Add(Strings.Left(sChoicesLeft, InStr(sChoicesLeft, sChoiceSeparator) - 1))
                                     cboDBF11.AutoCompleteSource = AutoCompleteSource.ListItems
                                     cboDBF11.AutoCompleteMode = AutoCompleteMode.Suggest
                                     cboDBF11.DropDownStyle = ComboBoxStyle.DropDownList
-                                Case 12 : cboDBF12.Items.Add(Strings.Left(tempprevious, InStr(tempprevious, G_RTB_CtrlNm) - 1))
+                                Case 12 : cboDBF12.Items.Add(Strings.Left(sChoicesLeft, InStr(sChoicesLeft, sChoiceSeparator) - 1))
                                     cboDBF12.AutoCompleteSource = AutoCompleteSource.ListItems
                                     cboDBF12.AutoCompleteMode = AutoCompleteMode.Suggest
                                     cboDBF12.DropDownStyle = ComboBoxStyle.DropDownList
-                                Case 13 : cboDBF13.Items.Add(Strings.Left(tempprevious, InStr(tempprevious, G_RTB_CtrlNm) - 1))
+                                Case 13 : cboDBF13.Items.Add(Strings.Left(sChoicesLeft, InStr(sChoicesLeft, sChoiceSeparator) - 1))
                                     cboDBF13.AutoCompleteSource = AutoCompleteSource.ListItems
                                     cboDBF13.AutoCompleteMode = AutoCompleteMode.Suggest
                                     cboDBF13.DropDownStyle = ComboBoxStyle.DropDownList
-                                Case 14 : cboDBF14.Items.Add(Strings.Left(tempprevious, InStr(tempprevious, G_RTB_CtrlNm) - 1))
+                                Case 14 : cboDBF14.Items.Add(Strings.Left(sChoicesLeft, InStr(sChoicesLeft, sChoiceSeparator) - 1))
                                     cboDBF14.AutoCompleteSource = AutoCompleteSource.ListItems
                                     cboDBF14.AutoCompleteMode = AutoCompleteMode.Suggest
                                     cboDBF14.DropDownStyle = ComboBoxStyle.DropDownList
-                                Case 15 : cboDBF15.Items.Add(Strings.Left(tempprevious, InStr(tempprevious, G_RTB_CtrlNm) - 1))
+                                Case 15 : cboDBF15.Items.Add(Strings.Left(sChoicesLeft, InStr(sChoicesLeft, sChoiceSeparator) - 1))
                                     cboDBF15.AutoCompleteSource = AutoCompleteSource.ListItems
                                     cboDBF15.AutoCompleteMode = AutoCompleteMode.Suggest
                                     cboDBF15.DropDownStyle = ComboBoxStyle.DropDownList
-                                Case 16 : cboDBF16.Items.Add(Strings.Left(tempprevious, InStr(tempprevious, G_RTB_CtrlNm) - 1))
+                                Case 16 : cboDBF16.Items.Add(Strings.Left(sChoicesLeft, InStr(sChoicesLeft, sChoiceSeparator) - 1))
                                     cboDBF16.AutoCompleteSource = AutoCompleteSource.ListItems
                                     cboDBF16.AutoCompleteMode = AutoCompleteMode.Suggest
                                     cboDBF16.DropDownStyle = ComboBoxStyle.DropDownList
-                                Case 17 : cboDBF17.Items.Add(Strings.Left(tempprevious, InStr(tempprevious, G_RTB_CtrlNm) - 1))
+                                Case 17 : cboDBF17.Items.Add(Strings.Left(sChoicesLeft, InStr(sChoicesLeft, sChoiceSeparator) - 1))
                                     cboDBF17.AutoCompleteSource = AutoCompleteSource.ListItems
                                     cboDBF17.AutoCompleteMode = AutoCompleteMode.Suggest
                                     cboDBF17.DropDownStyle = ComboBoxStyle.DropDownList
-                                Case 18 : cboDBF18.Items.Add(Strings.Left(tempprevious, InStr(tempprevious, G_RTB_CtrlNm) - 1))
+                                Case 18 : cboDBF18.Items.Add(Strings.Left(sChoicesLeft, InStr(sChoicesLeft, sChoiceSeparator) - 1))
                                     cboDBF18.AutoCompleteSource = AutoCompleteSource.ListItems
                                     cboDBF18.AutoCompleteMode = AutoCompleteMode.Suggest
                                     cboDBF18.DropDownStyle = ComboBoxStyle.DropDownList
-                                Case 19 : cboDBF19.Items.Add(Strings.Left(tempprevious, InStr(tempprevious, G_RTB_CtrlNm) - 1))
+                                Case 19 : cboDBF19.Items.Add(Strings.Left(sChoicesLeft, InStr(sChoicesLeft, sChoiceSeparator) - 1))
                                     cboDBF19.AutoCompleteSource = AutoCompleteSource.ListItems
                                     cboDBF19.AutoCompleteMode = AutoCompleteMode.Suggest
                                     cboDBF19.DropDownStyle = ComboBoxStyle.DropDownList
-                                Case 20 : cboDBF20.Items.Add(Strings.Left(tempprevious, InStr(tempprevious, G_RTB_CtrlNm) - 1))
+                                Case 20 : cboDBF20.Items.Add(Strings.Left(sChoicesLeft, InStr(sChoicesLeft, sChoiceSeparator) - 1))
                                     cboDBF20.AutoCompleteSource = AutoCompleteSource.ListItems
                                     cboDBF20.AutoCompleteMode = AutoCompleteMode.Suggest
                                     cboDBF20.DropDownStyle = ComboBoxStyle.DropDownList
                             End Select
                             ' Moves past the choice just added. The loop ends once nothing is left
                             ' after the last separator.
-                            If tempprevious = G_RTB_CtrlNm Then
-                                tempprevious = ""
+                            If sChoicesLeft = sChoiceSeparator Then
+                                sChoicesLeft = ""
                             Else
-                                tempprevious = Mid(tempprevious, InStr(tempprevious, G_RTB_CtrlNm) + 1)
+                                sChoicesLeft = Mid(sChoicesLeft, InStr(sChoicesLeft, sChoiceSeparator) + 1)
                             End If
                         End While
                         '****************************************

@@ -112,7 +112,7 @@ Partial Public Class DigitSpan
 
     Public Sub UpdateFileName(ByVal iControl As Integer)
         Dim spvUserFileName As String = spvClientDataPath & sMSG_GetMessageText("FNPRE")
-        Dim sFNName As Integer = 0
+        Dim iFNItem As Integer = 0
 
         ' These buttons are shown even when file-name updates are suppressed.
         btnC03SaveCurrentRecord.Visible = True
@@ -127,7 +127,7 @@ Partial Public Class DigitSpan
                 spvUserFileName = spvUserFileName & pgC00DemographicsPage.Controls(spvDBFControlName(ipbX)).Text.Replace(" ", "_")
             End If
             ' The name is shown in the last item of type "FN"; with none, index 0 is used.
-            If spvDBFTypes(ipbX) = "FN" Then sFNName = ipbX
+            If spvDBFTypes(ipbX) = "FN" Then iFNItem = ipbX
         Next
         spvUserFileName = spvUserFileName & sMSG_GetMessageText("FNEXT")
 
@@ -139,7 +139,7 @@ Partial Public Class DigitSpan
         If Len(Trim(spvDBFCurrentExternalFileName)) > 0 And spvDBFCurrentExternalFileName <> spvDBFCurrentUserFileName Then
             spvDBFCurrentUserFileName = spvDBFCurrentExternalFileName
         End If
-        pgC00DemographicsPage.Controls(spvDBFControlName(sFNName)).Text = spvDBFCurrentUserFileName
+        pgC00DemographicsPage.Controls(spvDBFControlName(iFNItem)).Text = spvDBFCurrentUserFileName
 
     End Sub
 
@@ -297,10 +297,10 @@ Partial Public Class DigitSpan
 
     Private Function bpvDBFSaveData(Optional ByVal bPrompt As Boolean = True, Optional bWriteCumulative As Boolean = False, Optional bWriteDST As Boolean = True) As Boolean
         Dim bSuccess As Boolean
-        Dim spvDriberData As String                    'Data for cumulative file
+        Dim spvCumulativeLine As String                    'Data for cumulative file
         Dim spvRepeaterTrim As String                  'Data without carriage return line feeds
         Dim spvDigitSpanTest As String                 'temporary variable for parsing
-        Dim spvParse As StreamWriter
+        Dim swCumulative As StreamWriter
         Dim xFile As StreamWriter = Nothing
         Dim ipdRepeatedLine As Integer
         Dim ipdCRLFPos As Integer
@@ -310,7 +310,7 @@ Partial Public Class DigitSpan
         Dim ipvDigitSpanItems As Integer
 
         'Fix for the Test Summary version
-        spvDriberData = ""
+        spvCumulativeLine = ""
         ' CInt runs before the Try, so a non-numeric NTEST message raises out of this function
         ' instead of showing the write-error box.
         ipbNTests = CInt(sMSG_GetMessageText("NTEST"))
@@ -380,30 +380,30 @@ Partial Public Class DigitSpan
             End If
 
             If bWriteCumulative = True Then
-                spvDriberData = ""
+                spvCumulativeLine = ""
                 For ipbX As Integer = 1 To ipvNumberOfDBFItems
                     Select Case spvDBFTypes(ipbX)
                         Case "TX", "NT", "FN", "DT", "RO"
                             If spvDBFVNames(ipbX) = "FileVers" Then
-                                spvDriberData &= spvDigitSpanProgramVersion.PadRight(10) & "|"
+                                spvCumulativeLine &= spvDigitSpanProgramVersion.PadRight(10) & "|"
                             Else
                                 If spvDBFVNames(ipbX) = "FILENAME" Then
                                     ' Keeping the rightmost 80 characters keeps the end of a long
                                     ' path, where the file name is.
                                     If pgC00DemographicsPage.Controls("txtDBF" & ipbX.ToString("00")).Text.Length > 80 Then
-                                        spvDriberData &= Microsoft.VisualBasic.Right(pgC00DemographicsPage.Controls("txtDBF" & ipbX.ToString("00")).Text, 80) & "|"
+                                        spvCumulativeLine &= Microsoft.VisualBasic.Right(pgC00DemographicsPage.Controls("txtDBF" & ipbX.ToString("00")).Text, 80) & "|"
                                     Else
-                                        spvDriberData &= pgC00DemographicsPage.Controls("txtDBF" & ipbX.ToString("00")).Text.PadRight(80) & "|"
+                                        spvCumulativeLine &= pgC00DemographicsPage.Controls("txtDBF" & ipbX.ToString("00")).Text.PadRight(80) & "|"
                                     End If
                                 Else
                                     ' PadRight never truncates, so text longer than the declared
                                     ' length widens this column. A non-numeric length gives Val 0
                                     ' and no padding.
-                                    spvDriberData &= pgC00DemographicsPage.Controls("txtDBF" & ipbX.ToString("00")).Text.PadRight(Val(spvDBFLens(ipbX))) & "|"
+                                    spvCumulativeLine &= pgC00DemographicsPage.Controls("txtDBF" & ipbX.ToString("00")).Text.PadRight(Val(spvDBFLens(ipbX))) & "|"
                                 End If
                             End If
                         Case "CB"
-                            spvDriberData &= pgC00DemographicsPage.Controls("cboDBF" & ipbX.ToString("00")).Text.PadRight(Val(spvDBFLens(ipbX))) & "|"
+                            spvCumulativeLine &= pgC00DemographicsPage.Controls("cboDBF" & ipbX.ToString("00")).Text.PadRight(Val(spvDBFLens(ipbX))) & "|"
                         Case "RE"
                             ipdRepeatedLine = 0
                             spvDigitSpanTest = pgC00DemographicsPage.Controls("txtDBF" & ipbX.ToString("00")).Text
@@ -431,7 +431,7 @@ Partial Public Class DigitSpan
                                             ipdRepeatedLine = ipdRepeatedLine + 1
                                             If ipdRepeatedLine = 1 Then
                                                 spvRepeaterTrim = Microsoft.VisualBasic.Left(spvTestSeries & Space(60), 60)
-                                                spvDriberData &= spvRepeaterTrim & "|"          'copy the score string
+                                                spvCumulativeLine &= spvRepeaterTrim & "|"          'copy the score string
                                             End If
                                             spvDigitSpanTest = Mid(spvDigitSpanTest, ipdCRLFPos + 2)
                                             ' A line whose first two characters read as a number
@@ -442,17 +442,17 @@ Partial Public Class DigitSpan
                                             ' tried in the next slot; e.g. test 2, series 3, item
                                             ' 1 gives "020301".
                                             If Val(Microsoft.VisualBasic.Left(spvDigitSpanTest, 2)) > ipbtNum Or Len(spvDigitSpanTest) = 0 Then
-                                                spvDriberData &= Format(ipbtNum, "00") & Format(ipbThisSeries, "00") & Format(ipbThisItem, "00") & Space(39) & "|"
+                                                spvCumulativeLine &= Format(ipbtNum, "00") & Format(ipbThisSeries, "00") & Format(ipbThisItem, "00") & Space(39) & "|"
                                                 spvDigitSpanTest = vbCrLf & spvDigitSpanTest
                                             Else
                                                 ' Every item slot is exactly 45 characters plus "|",
                                                 ' filled or empty, so the columns in the cumulative
                                                 ' file stay aligned.
                                                 spvRepeaterTrim = Microsoft.VisualBasic.Left(Microsoft.VisualBasic.Left(spvDigitSpanTest, InStr(spvDigitSpanTest, vbCrLf) - 1) & Space(45), 45)
-                                                spvDriberData &= spvRepeaterTrim & "|"
+                                                spvCumulativeLine &= spvRepeaterTrim & "|"
                                             End If
                                         Else
-                                            spvDriberData &= Format(ipbtNum, "00") & Format(ipbThisSeries, "00") & Format(ipbThisItem, "00") & Space(39) & "|"
+                                            spvCumulativeLine &= Format(ipbtNum, "00") & Format(ipbThisSeries, "00") & Format(ipbThisItem, "00") & Space(39) & "|"
                                             spvDigitSpanTest = vbCrLf & spvDigitSpanTest
                                         End If
                                     Next ipbThisItem
@@ -474,9 +474,9 @@ Partial Public Class DigitSpan
         If bWriteCumulative = True Then
             ' The summary file is opened in append mode, one line per save, and only after the
             ' whole record string is built. An error here is outside the Try.
-            spvParse = New StreamWriter(spvDBFCurrentCumulativeFile, True)
-            spvParse.WriteLine(spvDriberData)
-            spvParse.Close()
+            swCumulative = New StreamWriter(spvDBFCurrentCumulativeFile, True)
+            swCumulative.WriteLine(spvCumulativeLine)
+            swCumulative.Close()
         End If
         Return True
 

@@ -23,7 +23,7 @@ Partial Public Class DigitSpan
         Dim ipLine As Integer
         '
         Dim ipNumberOfTests As Integer
-        Dim ipNRight(3) As Integer
+        Dim ipCorrectLength(3) As Integer
         Dim NRepeat(,) As Integer
 
         Dim sTargetInformation As String
@@ -59,17 +59,17 @@ Partial Public Class DigitSpan
         Dim RSPLN(10) As Object
         ' Per level, column 1 counts correct lines, column 2 counts lines seen, and column 3 holds
         ' the number of leading lines that are never scored.
-        Dim ipNRwrong(ipbNTests, 3) As Integer
+        Dim ipLevelCounts(ipbNTests, 3) As Integer
         '
         For I = 1 To ipbNTests
-            ipNRight(I) = 0
-            ipNRwrong(I, 1) = 0
-            ipNRwrong(I, 2) = 0
+            ipCorrectLength(I) = 0
+            ipLevelCounts(I, 1) = 0
+            ipLevelCounts(I, 2) = 0
             ' Column 3 is a threshold. A line of this level can count as correct only once column
             ' 2, the lines seen at this level, has passed it. Only the first character of each
             ' message is used, so each factor is 0 to 9. Factors 2 and 1 leave the first two lines
             ' of the level unscored.
-            ipNRwrong(I, 3) = Val(Strings.Left(sMSG_GetMessageText(Format(I, "0") & "LSNI"), 1)) * Val(Strings.Left(sMSG_GetMessageText(Format(I, "0") & "LSNT"), 1))
+            ipLevelCounts(I, 3) = Val(Strings.Left(sMSG_GetMessageText(Format(I, "0") & "LSNI"), 1)) * Val(Strings.Left(sMSG_GetMessageText(Format(I, "0") & "LSNT"), 1))
             '
             For IJ = 1 To 10
                 NRepeat(I, IJ) = 0
@@ -113,18 +113,18 @@ Partial Public Class DigitSpan
                 ' The first two characters are the level as two digits, e.g. "01". CInt throws on
                 ' anything else. The level must be 1 to ipbNTests; any other value is out of range
                 ' for the arrays and ends scoring with "Error".
-                ipNRwrong(ipCurrentTestLengthIndex, 2) += 1
+                ipLevelCounts(ipCurrentTestLengthIndex, 2) += 1
                 '
                 ' increment if line even
                 '
                 If ipLine Mod 2 = 0 Then ipSuccessCount += 1
                 '
                 '  see if this answer is correct 
-                If ipNRwrong(ipCurrentTestLengthIndex, 2) > ipNRwrong(ipCurrentTestLengthIndex, 3) AndAlso InStr(sPickedUp, "_C_") > 0 Then
+                If ipLevelCounts(ipCurrentTestLengthIndex, 2) > ipLevelCounts(ipCurrentTestLengthIndex, 3) AndAlso InStr(sPickedUp, "_C_") > 0 Then
                     '
                     ' increment  number of good tests
                     '
-                    ipNRwrong(ipCurrentTestLengthIndex, 1) += 1
+                    ipLevelCounts(ipCurrentTestLengthIndex, 1) += 1
                     '
                     NRepeat(ipCurrentTestLengthIndex, ipSuccessCount) += 1
                     '
@@ -137,7 +137,7 @@ Partial Public Class DigitSpan
                     ' "_C_". For "_C_ x_123456_ok" that is 6. Only the last correct line of a
                     ' level is kept. With no second underscore, Left gets -1 and throws, and the
                     ' Catch turns that into "Error".
-                    ipNRight(ipCurrentTestLengthIndex) = Len(Trim(Strings.Left(sTargetInformation, InStr(sTargetInformation, "_") - 1)))
+                    ipCorrectLength(ipCurrentTestLengthIndex) = Len(Trim(Strings.Left(sTargetInformation, InStr(sTargetInformation, "_") - 1)))
                     '
                 End If
 N829:
@@ -151,7 +151,7 @@ N829:
             ' of 10 or more prints two digits and shifts what follows.
             For ipTotalScore = 1 To ipbNTests
                 '
-                sScoringReport = sScoringReport & Format(ipTotalScore, "0=") & Format(ipNRwrong(ipTotalScore, 1), "00(")
+                sScoringReport = sScoringReport & Format(ipTotalScore, "0=") & Format(ipLevelCounts(ipTotalScore, 1), "00(")
                 '
                 For I = 1 To CInt(RSPLN(ipTotalScore) / 2)
                     sScoringReport = sScoringReport & Format(NRepeat(ipTotalScore, I), "0")
@@ -159,7 +159,7 @@ N829:
                 sScoringReport = sScoringReport & ")"
             Next ipTotalScore
             '
-            sScoringReport = sScoringReport & "T=" & Format(ipGoodResponses, "00") & ",L=" & Format(ipNRight(1), "0") & Format(ipNRight(2), "0") & Format(ipNRight(3), "0") & "|"
+            sScoringReport = sScoringReport & "T=" & Format(ipGoodResponses, "00") & ",L=" & Format(ipCorrectLength(1), "0") & Format(ipCorrectLength(2), "0") & Format(ipCorrectLength(3), "0") & "|"
             '
             '
             spvScoreTests = sScoringReport
